@@ -1674,12 +1674,7 @@ Public Class frmHaupt
     Private Sub MenuInfoUeber_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuInfoUeber.Click
 
         Try
-            Dim MyLicense As New License
-            Dim LicenseInfosForMeassage As License.MSGBoxComments_ApplicationInformations = Nothing
-            Dim NaechesteAufgabe As Boolean
-            Dim LicenseInfosForMeassage2 As License.MSGBoxComments_ApplicationInformations = Nothing
-            LicenseInfosForMeassage = AllLicenseInformations(LicenseInfosForMeassage2)
-            NaechesteAufgabe = MyLicense.ShowApplicationInfos(LicenseInfosForMeassage)
+            frmInfo.ShowDialog()
             MyBase.Show()
 
         Catch ex As Exception
