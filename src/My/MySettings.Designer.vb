@@ -41,3 +41,16 @@ Namespace My
         End Property
     End Class
 End Namespace
+
+Namespace My
+
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute()>
+    Friend Module MySettingsProperty
+
+        Friend ReadOnly Property Settings() As Global.PCDMIS_To_Pallet_Manager.My.MySettings
+            Get
+                Return Global.PCDMIS_To_Pallet_Manager.My.MySettings.Default
+            End Get
+        End Property
+    End Module
+End Namespace

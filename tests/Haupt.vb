@@ -1,0 +1,84 @@
+Imports System.Threading
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' frmHaupt behind the licence check: frmHaupt_Load, which ends the process at the licence
+''' refusal, never runs; the test sets what it would have left (a settings folder of its own, the
+''' settings, the language, the path parts) and calls the rest on the UI thread.
+''' </summary>
+Friend NotInheritable Class Haupt
+    Implements IDisposable
+
+    Friend Form As frmHaupt
+    Friend ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName()) & "/"
+
+    ''' <summary>One UI thread for all tests: under Mono a message loop ends only once in a process.</summary>
+    Private Shared ReadOnly Ui As Control = UiThread()
+
+    Private Shared Function UiThread() As Control
+        Dim Ready As New ManualResetEventSlim
+        Dim Invoker As Control = Nothing
+        Dim MessageLoop As New Thread(Sub()
+                                          Invoker = New Control()
+                                          Invoker.CreateControl()
+                                          Ready.Set()
+                                          Application.Run()
+                                      End Sub)
+        MessageLoop.SetApartmentState(ApartmentState.STA)
+        MessageLoop.IsBackground = True
+        MessageLoop.Start()
+        Ready.Wait()
+        Return Invoker
+    End Function
+
+    Friend Sub New(Optional Settings As Action = Nothing)
+        Directory.CreateDirectory(Folder & "Communication")
+        APPSettings = Nothing
+        APPSettings.APPPath = AppDomain.CurrentDomain.BaseDirectory & "\"
+        APPSettings.FolderAlleUserEinstellungen = Folder
+        AllUserSettingsFolder.FolderAlleUserEinstellungen = Folder
+        PCD = Nothing
+        Ui.Invoke(Sub()
+                      Form = PCDMIS_To_Pallet_Manager.My.MyProject.Forms.frmHaupt
+                      Dim Handle = Form.Handle
+                      If Settings IsNot Nothing Then Settings()
+                      APPIniLesen()
+                      SpracheLaden()
+                      ProgrammPfadBestandsteileErmitteln()
+                      Form.TCPIPStatusObject = Form.TCPIPStatus
+                      Form.TCPIPStatusObject.Text = Form.StatusInformations.NotConected
+                      APPSettings.Mapping = New List(Of Mapping_)
+                      APPSettings.ProzessListe = New List(Of String)
+                      PCD.Visible = True
+                  End Sub)
+    End Sub
+
+    Friend Sub Run(Action As Action)
+        Ui.Invoke(Action)
+    End Sub
+
+    Friend Function Run(Of T)(Func As Func(Of T)) As T
+        Return CType(Ui.Invoke(Func), T)
+    End Function
+
+    ''' <summary>The communication log of today.</summary>
+    Friend ReadOnly Property Log As String
+        Get
+            Dim LogFile As String = Folder & "Communication/" & Date.Today.ToOADate() & ".txt"
+            Return If(File.Exists(LogFile), File.ReadAllText(LogFile), "")
+        End Get
+    End Property
+
+    Friend Shared Sub WaitFor(Condition As Func(Of Boolean), Optional Seconds As Integer = 60)
+        Dim Until As Date = Date.Now.AddSeconds(Seconds)
+        Do Until Condition()
+            Assert.True(Date.Now < Until, "timed out")
+            Thread.Sleep(100)
+        Loop
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Run(Sub() Form.Dispose())
+    End Sub
+End Class
