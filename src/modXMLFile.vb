@@ -91,9 +91,10 @@ Module modXMLFile
                         End Select
                     Loop
 
-                    ' The last nest has no following nest element to store it, so it is added
-                    ' here.
+                    ' The last nest has no following nest element to store it, nor its last area,
+                    ' so both are added here.
                     If (IsNothing(FirstNest.Name)) = False Then
+                        If (IsNothing(FirstAreaOfNest.Name)) = False Then FirstNest.Areas.Add(FirstAreaOfNest)
                         DataList.Add(FirstNest)
                     End If
 
@@ -102,9 +103,11 @@ Module modXMLFile
                 Return DataList
             Else
                 ' A missing file shows a message, sets the status back to connected and returns an
-                ' empty list.
+                ' empty list. This runs on the listening thread, whose own frmHaupt default
+                ' instance would be a new form, so the open main form is used.
                 InfoXMLFileDoesntExist(XMLFileName)
-                frmHaupt.TCPIPStatusObject.Text = frmHaupt.StatusInformations.Conected
+                Dim Haupt As frmHaupt = CType(Application.OpenForms("frmHaupt"), frmHaupt)
+                Haupt.TCPIPStatusObject.Text = Haupt.StatusInformations.Conected
             End If
         Catch ex As Exception
             InfoDateoKoennenNichtGelesenWerdenDebugdateiSchreiben(ex.StackTrace)
