@@ -58,6 +58,11 @@ Friend NotInheritable Class Haupt
         Ui.Invoke(Action)
     End Sub
 
+    ''' <summary>Runs on the UI thread without waiting, for what shows a message box there.</summary>
+    Friend Sub Post(Action As Action)
+        Ui.BeginInvoke(Action)
+    End Sub
+
     Friend Function Run(Of T)(Func As Func(Of T)) As T
         Return CType(Ui.Invoke(Func), T)
     End Function
@@ -78,7 +83,38 @@ Friend NotInheritable Class Haupt
         Loop
     End Sub
 
+    ''' <summary>
+    ''' Shows frmHaupt as the program does once frmHaupt_Load has passed the licence check: Load,
+    ''' which ends at the refusal here, is taken off first.
+    ''' </summary>
+    Friend Sub Show()
+        Run(Sub()
+                GetType(Form).GetEvent("Load").RemoveEventHandler(Form, [Delegate].CreateDelegate(GetType(EventHandler), Form, GetType(frmHaupt).GetMethod("frmHaupt_Load", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)))
+                Form.Show()
+            End Sub)
+    End Sub
+
+    ''' <summary>Waits for the program's message box with this caption and closes it, as the user does.</summary>
+    Friend Sub Confirm(Caption As String)
+        Dim Box As Form = Nothing
+        WaitFor(Function()
+                    Box = Run(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Text = Caption))
+                    Return Box IsNot Nothing
+                End Function)
+        Box.Invoke(Sub() Box.Close())
+    End Sub
+
+    ''' <summary>Raises a click, double click or key on the program's controls, as the user does.</summary>
+    Friend Sub Raise(Target As Object, Handler As String, Optional Args As EventArgs = Nothing)
+        Dim Arguments As EventArgs = If(Args, EventArgs.Empty)
+        Run(Sub() Target.GetType().GetMethod(Handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {Arguments.GetType()}, Nothing).Invoke(Target, {Arguments}))
+    End Sub
+
+    ''' <summary>Closes the connection as the program's exit does and waits for its listener to end.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
+        Run(Sub() Form.StopConnectingAsClient())
+        Dim Listening = CType(GetType(frmHaupt).GetField("t", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Form), Thread)
+        If Listening.IsAlive Then Listening.Join(10000)
         Run(Sub() Form.Dispose())
     End Sub
 End Class
