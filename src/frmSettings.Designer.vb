@@ -110,7 +110,7 @@ Partial Class frmSettings
         '
         Me.lblNestKnotenName.Location = New Point(8, 25)
         Me.lblNestKnotenName.Name = "lblNestKnotenName"
-        Me.lblNestKnotenName.Size = New Size(172, 20)
+        Me.lblNestKnotenName.Size = New Size(200, 20)
         Me.lblNestKnotenName.TabIndex = 1
         Me.lblNestKnotenName.Text = "NestKnotenName_"
         '
@@ -119,16 +119,16 @@ Partial Class frmSettings
         Me.tbxNestKnotenName.BackColor = Color.FromArgb(CType(CType(63, Byte), Integer), CType(CType(83, Byte), Integer), CType(CType(90, Byte), Integer))
         Me.tbxNestKnotenName.BorderStyle = BorderStyle.FixedSingle
         Me.tbxNestKnotenName.ForeColor = Color.White
-        Me.tbxNestKnotenName.Location = New Point(185, 22)
+        Me.tbxNestKnotenName.Location = New Point(210, 22)
         Me.tbxNestKnotenName.Name = "tbxNestKnotenName"
-        Me.tbxNestKnotenName.Size = New Size(198, 23)
+        Me.tbxNestKnotenName.Size = New Size(173, 23)
         Me.tbxNestKnotenName.TabIndex = 2
         '
         'lblMSRPALStartstring
         '
         Me.lblMSRPALStartstring.Location = New Point(8, 53)
         Me.lblMSRPALStartstring.Name = "lblMSRPALStartstring"
-        Me.lblMSRPALStartstring.Size = New Size(172, 20)
+        Me.lblMSRPALStartstring.Size = New Size(200, 20)
         Me.lblMSRPALStartstring.TabIndex = 3
         Me.lblMSRPALStartstring.Text = "MSRPALStartstring_"
         '
@@ -137,32 +137,32 @@ Partial Class frmSettings
         Me.tbxMSRPALStartstring.BackColor = Color.FromArgb(CType(CType(63, Byte), Integer), CType(CType(83, Byte), Integer), CType(CType(90, Byte), Integer))
         Me.tbxMSRPALStartstring.BorderStyle = BorderStyle.FixedSingle
         Me.tbxMSRPALStartstring.ForeColor = Color.White
-        Me.tbxMSRPALStartstring.Location = New Point(185, 50)
+        Me.tbxMSRPALStartstring.Location = New Point(210, 50)
         Me.tbxMSRPALStartstring.Name = "tbxMSRPALStartstring"
-        Me.tbxMSRPALStartstring.Size = New Size(198, 23)
+        Me.tbxMSRPALStartstring.Size = New Size(173, 23)
         Me.tbxMSRPALStartstring.TabIndex = 4
         '
         'lblPartDataFrom
         '
         Me.lblPartDataFrom.Location = New Point(8, 81)
         Me.lblPartDataFrom.Name = "lblPartDataFrom"
-        Me.lblPartDataFrom.Size = New Size(172, 20)
+        Me.lblPartDataFrom.Size = New Size(200, 20)
         Me.lblPartDataFrom.TabIndex = 5
         Me.lblPartDataFrom.Text = "PartDataFrom_"
         '
         'rbtXMLFile
         '
-        Me.rbtXMLFile.Location = New Point(185, 78)
+        Me.rbtXMLFile.Location = New Point(210, 78)
         Me.rbtXMLFile.Name = "rbtXMLFile"
-        Me.rbtXMLFile.Size = New Size(95, 23)
+        Me.rbtXMLFile.Size = New Size(85, 23)
         Me.rbtXMLFile.TabIndex = 6
         Me.rbtXMLFile.Text = "XMLFile_"
         '
         'rbtString
         '
-        Me.rbtString.Location = New Point(285, 78)
+        Me.rbtString.Location = New Point(300, 78)
         Me.rbtString.Name = "rbtString"
-        Me.rbtString.Size = New Size(98, 23)
+        Me.rbtString.Size = New Size(83, 23)
         Me.rbtString.TabIndex = 7
         Me.rbtString.Text = "String_"
         '
@@ -170,7 +170,7 @@ Partial Class frmSettings
         '
         Me.lblSeparator.Location = New Point(8, 109)
         Me.lblSeparator.Name = "lblSeparator"
-        Me.lblSeparator.Size = New Size(172, 20)
+        Me.lblSeparator.Size = New Size(200, 20)
         Me.lblSeparator.TabIndex = 8
         Me.lblSeparator.Text = "Separator_"
         '
@@ -179,16 +179,16 @@ Partial Class frmSettings
         Me.tbxSeparator.BackColor = Color.FromArgb(CType(CType(63, Byte), Integer), CType(CType(83, Byte), Integer), CType(CType(90, Byte), Integer))
         Me.tbxSeparator.BorderStyle = BorderStyle.FixedSingle
         Me.tbxSeparator.ForeColor = Color.White
-        Me.tbxSeparator.Location = New Point(185, 106)
+        Me.tbxSeparator.Location = New Point(210, 106)
         Me.tbxSeparator.Name = "tbxSeparator"
-        Me.tbxSeparator.Size = New Size(198, 23)
+        Me.tbxSeparator.Size = New Size(173, 23)
         Me.tbxSeparator.TabIndex = 9
         '
         'lblXMLStartFilePath
         '
         Me.lblXMLStartFilePath.Location = New Point(8, 137)
         Me.lblXMLStartFilePath.Name = "lblXMLStartFilePath"
-        Me.lblXMLStartFilePath.Size = New Size(172, 20)
+        Me.lblXMLStartFilePath.Size = New Size(200, 20)
         Me.lblXMLStartFilePath.TabIndex = 10
         Me.lblXMLStartFilePath.Text = "XMLStartFilePath_"
         '
@@ -197,9 +197,9 @@ Partial Class frmSettings
         Me.tbxXMLStartFilePath.BackColor = Color.FromArgb(CType(CType(63, Byte), Integer), CType(CType(83, Byte), Integer), CType(CType(90, Byte), Integer))
         Me.tbxXMLStartFilePath.BorderStyle = BorderStyle.FixedSingle
         Me.tbxXMLStartFilePath.ForeColor = Color.White
-        Me.tbxXMLStartFilePath.Location = New Point(185, 134)
+        Me.tbxXMLStartFilePath.Location = New Point(210, 134)
         Me.tbxXMLStartFilePath.Name = "tbxXMLStartFilePath"
-        Me.tbxXMLStartFilePath.Size = New Size(198, 23)
+        Me.tbxXMLStartFilePath.Size = New Size(173, 23)
         Me.tbxXMLStartFilePath.TabIndex = 11
         '
         'grpTeileprogramm
@@ -222,7 +222,7 @@ Partial Class frmSettings
         '
         Me.lblStartPartProgramFromPath.Location = New Point(8, 25)
         Me.lblStartPartProgramFromPath.Name = "lblStartPartProgramFromPath"
-        Me.lblStartPartProgramFromPath.Size = New Size(172, 20)
+        Me.lblStartPartProgramFromPath.Size = New Size(200, 20)
         Me.lblStartPartProgramFromPath.TabIndex = 13
         Me.lblStartPartProgramFromPath.Text = "StartPartProgramFromPath_"
         '
@@ -231,9 +231,9 @@ Partial Class frmSettings
         Me.tbxStartPartProgramFromPath.BackColor = Color.FromArgb(CType(CType(63, Byte), Integer), CType(CType(83, Byte), Integer), CType(CType(90, Byte), Integer))
         Me.tbxStartPartProgramFromPath.BorderStyle = BorderStyle.FixedSingle
         Me.tbxStartPartProgramFromPath.ForeColor = Color.White
-        Me.tbxStartPartProgramFromPath.Location = New Point(185, 22)
+        Me.tbxStartPartProgramFromPath.Location = New Point(210, 22)
         Me.tbxStartPartProgramFromPath.Name = "tbxStartPartProgramFromPath"
-        Me.tbxStartPartProgramFromPath.Size = New Size(198, 23)
+        Me.tbxStartPartProgramFromPath.Size = New Size(173, 23)
         Me.tbxStartPartProgramFromPath.TabIndex = 14
         '
         'chkVollPartProgramWithPath
@@ -248,7 +248,7 @@ Partial Class frmSettings
         '
         Me.lblArgumentStringForPartprogramString.Location = New Point(8, 81)
         Me.lblArgumentStringForPartprogramString.Name = "lblArgumentStringForPartprogramString"
-        Me.lblArgumentStringForPartprogramString.Size = New Size(172, 20)
+        Me.lblArgumentStringForPartprogramString.Size = New Size(200, 20)
         Me.lblArgumentStringForPartprogramString.TabIndex = 16
         Me.lblArgumentStringForPartprogramString.Text = "ArgumentStringForPartprogramString_"
         '
@@ -257,9 +257,9 @@ Partial Class frmSettings
         Me.tbxArgumentStringForPartprogramString.BackColor = Color.FromArgb(CType(CType(63, Byte), Integer), CType(CType(83, Byte), Integer), CType(CType(90, Byte), Integer))
         Me.tbxArgumentStringForPartprogramString.BorderStyle = BorderStyle.FixedSingle
         Me.tbxArgumentStringForPartprogramString.ForeColor = Color.White
-        Me.tbxArgumentStringForPartprogramString.Location = New Point(185, 78)
+        Me.tbxArgumentStringForPartprogramString.Location = New Point(210, 78)
         Me.tbxArgumentStringForPartprogramString.Name = "tbxArgumentStringForPartprogramString"
-        Me.tbxArgumentStringForPartprogramString.Size = New Size(198, 23)
+        Me.tbxArgumentStringForPartprogramString.Size = New Size(173, 23)
         Me.tbxArgumentStringForPartprogramString.TabIndex = 17
         '
         'chkUseProgrammMapping
@@ -311,7 +311,7 @@ Partial Class frmSettings
         '
         Me.lblTCPIP.Location = New Point(8, 25)
         Me.lblTCPIP.Name = "lblTCPIP"
-        Me.lblTCPIP.Size = New Size(172, 20)
+        Me.lblTCPIP.Size = New Size(200, 20)
         Me.lblTCPIP.TabIndex = 21
         Me.lblTCPIP.Text = "TCPIP_"
         '
@@ -320,16 +320,16 @@ Partial Class frmSettings
         Me.tbxTCPIP.BackColor = Color.FromArgb(CType(CType(63, Byte), Integer), CType(CType(83, Byte), Integer), CType(CType(90, Byte), Integer))
         Me.tbxTCPIP.BorderStyle = BorderStyle.FixedSingle
         Me.tbxTCPIP.ForeColor = Color.White
-        Me.tbxTCPIP.Location = New Point(185, 22)
+        Me.tbxTCPIP.Location = New Point(210, 22)
         Me.tbxTCPIP.Name = "tbxTCPIP"
-        Me.tbxTCPIP.Size = New Size(198, 23)
+        Me.tbxTCPIP.Size = New Size(173, 23)
         Me.tbxTCPIP.TabIndex = 22
         '
         'lblPort
         '
         Me.lblPort.Location = New Point(8, 53)
         Me.lblPort.Name = "lblPort"
-        Me.lblPort.Size = New Size(172, 20)
+        Me.lblPort.Size = New Size(200, 20)
         Me.lblPort.TabIndex = 23
         Me.lblPort.Text = "Port_"
         '
@@ -338,16 +338,16 @@ Partial Class frmSettings
         Me.tbxPort.BackColor = Color.FromArgb(CType(CType(63, Byte), Integer), CType(CType(83, Byte), Integer), CType(CType(90, Byte), Integer))
         Me.tbxPort.BorderStyle = BorderStyle.FixedSingle
         Me.tbxPort.ForeColor = Color.White
-        Me.tbxPort.Location = New Point(185, 50)
+        Me.tbxPort.Location = New Point(210, 50)
         Me.tbxPort.Name = "tbxPort"
-        Me.tbxPort.Size = New Size(198, 23)
+        Me.tbxPort.Size = New Size(173, 23)
         Me.tbxPort.TabIndex = 24
         '
         'lblSendStringOnEndOfPartProgram
         '
         Me.lblSendStringOnEndOfPartProgram.Location = New Point(8, 81)
         Me.lblSendStringOnEndOfPartProgram.Name = "lblSendStringOnEndOfPartProgram"
-        Me.lblSendStringOnEndOfPartProgram.Size = New Size(172, 20)
+        Me.lblSendStringOnEndOfPartProgram.Size = New Size(200, 20)
         Me.lblSendStringOnEndOfPartProgram.TabIndex = 25
         Me.lblSendStringOnEndOfPartProgram.Text = "SendStringOnEndOfPartProgram_"
         '
@@ -356,9 +356,9 @@ Partial Class frmSettings
         Me.tbxSendStringOnEndOfPartProgram.BackColor = Color.FromArgb(CType(CType(63, Byte), Integer), CType(CType(83, Byte), Integer), CType(CType(90, Byte), Integer))
         Me.tbxSendStringOnEndOfPartProgram.BorderStyle = BorderStyle.FixedSingle
         Me.tbxSendStringOnEndOfPartProgram.ForeColor = Color.White
-        Me.tbxSendStringOnEndOfPartProgram.Location = New Point(185, 78)
+        Me.tbxSendStringOnEndOfPartProgram.Location = New Point(210, 78)
         Me.tbxSendStringOnEndOfPartProgram.Name = "tbxSendStringOnEndOfPartProgram"
-        Me.tbxSendStringOnEndOfPartProgram.Size = New Size(198, 23)
+        Me.tbxSendStringOnEndOfPartProgram.Size = New Size(173, 23)
         Me.tbxSendStringOnEndOfPartProgram.TabIndex = 26
         '
         'grpAblauf
@@ -385,7 +385,7 @@ Partial Class frmSettings
         '
         Me.lblShutDownCounter.Location = New Point(8, 25)
         Me.lblShutDownCounter.Name = "lblShutDownCounter"
-        Me.lblShutDownCounter.Size = New Size(172, 20)
+        Me.lblShutDownCounter.Size = New Size(200, 20)
         Me.lblShutDownCounter.TabIndex = 28
         Me.lblShutDownCounter.Text = "ShutDownCounter_"
         '
@@ -395,16 +395,16 @@ Partial Class frmSettings
         Me.nudShutDownCounter.BorderStyle = BorderStyle.FixedSingle
         Me.nudShutDownCounter.ForeColor = Color.White
         Me.nudShutDownCounter.Maximum = New Decimal(New Integer() {100000, 0, 0, 0})
-        Me.nudShutDownCounter.Location = New Point(185, 22)
+        Me.nudShutDownCounter.Location = New Point(210, 22)
         Me.nudShutDownCounter.Name = "nudShutDownCounter"
-        Me.nudShutDownCounter.Size = New Size(198, 23)
+        Me.nudShutDownCounter.Size = New Size(173, 23)
         Me.nudShutDownCounter.TabIndex = 29
         '
         'lblWaitTimeOnStartPCDMIS
         '
         Me.lblWaitTimeOnStartPCDMIS.Location = New Point(8, 53)
         Me.lblWaitTimeOnStartPCDMIS.Name = "lblWaitTimeOnStartPCDMIS"
-        Me.lblWaitTimeOnStartPCDMIS.Size = New Size(172, 20)
+        Me.lblWaitTimeOnStartPCDMIS.Size = New Size(200, 20)
         Me.lblWaitTimeOnStartPCDMIS.TabIndex = 30
         Me.lblWaitTimeOnStartPCDMIS.Text = "WaitTimeOnStartPCDMIS_"
         '
@@ -414,9 +414,9 @@ Partial Class frmSettings
         Me.nudWaitTimeOnStartPCDMIS.BorderStyle = BorderStyle.FixedSingle
         Me.nudWaitTimeOnStartPCDMIS.ForeColor = Color.White
         Me.nudWaitTimeOnStartPCDMIS.Maximum = New Decimal(New Integer() {100000, 0, 0, 0})
-        Me.nudWaitTimeOnStartPCDMIS.Location = New Point(185, 50)
+        Me.nudWaitTimeOnStartPCDMIS.Location = New Point(210, 50)
         Me.nudWaitTimeOnStartPCDMIS.Name = "nudWaitTimeOnStartPCDMIS"
-        Me.nudWaitTimeOnStartPCDMIS.Size = New Size(198, 23)
+        Me.nudWaitTimeOnStartPCDMIS.Size = New Size(173, 23)
         Me.nudWaitTimeOnStartPCDMIS.TabIndex = 31
         '
         'chkPARK
@@ -431,7 +431,7 @@ Partial Class frmSettings
         '
         Me.lblKeepCMMFreeAfterRunAfter.Location = New Point(8, 109)
         Me.lblKeepCMMFreeAfterRunAfter.Name = "lblKeepCMMFreeAfterRunAfter"
-        Me.lblKeepCMMFreeAfterRunAfter.Size = New Size(172, 20)
+        Me.lblKeepCMMFreeAfterRunAfter.Size = New Size(200, 20)
         Me.lblKeepCMMFreeAfterRunAfter.TabIndex = 33
         Me.lblKeepCMMFreeAfterRunAfter.Text = "KeepCMMFreeAfterRunAfter_"
         '
@@ -441,9 +441,9 @@ Partial Class frmSettings
         Me.nudKeepCMMFreeAfterRunAfter.BorderStyle = BorderStyle.FixedSingle
         Me.nudKeepCMMFreeAfterRunAfter.ForeColor = Color.White
         Me.nudKeepCMMFreeAfterRunAfter.Maximum = New Decimal(New Integer() {100000, 0, 0, 0})
-        Me.nudKeepCMMFreeAfterRunAfter.Location = New Point(185, 106)
+        Me.nudKeepCMMFreeAfterRunAfter.Location = New Point(210, 106)
         Me.nudKeepCMMFreeAfterRunAfter.Name = "nudKeepCMMFreeAfterRunAfter"
-        Me.nudKeepCMMFreeAfterRunAfter.Size = New Size(198, 23)
+        Me.nudKeepCMMFreeAfterRunAfter.Size = New Size(173, 23)
         Me.nudKeepCMMFreeAfterRunAfter.TabIndex = 34
         '
         'chkAlwaysInTheForeground
@@ -466,7 +466,7 @@ Partial Class frmSettings
         '
         Me.lblCommunicationFilesOlderThan.Location = New Point(8, 193)
         Me.lblCommunicationFilesOlderThan.Name = "lblCommunicationFilesOlderThan"
-        Me.lblCommunicationFilesOlderThan.Size = New Size(172, 20)
+        Me.lblCommunicationFilesOlderThan.Size = New Size(200, 20)
         Me.lblCommunicationFilesOlderThan.TabIndex = 37
         Me.lblCommunicationFilesOlderThan.Text = "CommunicationFilesOlderThan_"
         '
@@ -476,9 +476,9 @@ Partial Class frmSettings
         Me.nudCommunicationFilesOlderThan.BorderStyle = BorderStyle.FixedSingle
         Me.nudCommunicationFilesOlderThan.ForeColor = Color.White
         Me.nudCommunicationFilesOlderThan.Maximum = New Decimal(New Integer() {100000, 0, 0, 0})
-        Me.nudCommunicationFilesOlderThan.Location = New Point(185, 190)
+        Me.nudCommunicationFilesOlderThan.Location = New Point(210, 190)
         Me.nudCommunicationFilesOlderThan.Name = "nudCommunicationFilesOlderThan"
-        Me.nudCommunicationFilesOlderThan.Size = New Size(198, 23)
+        Me.nudCommunicationFilesOlderThan.Size = New Size(173, 23)
         Me.nudCommunicationFilesOlderThan.TabIndex = 38
         '
         'grpProgrammkopie
@@ -522,7 +522,7 @@ Partial Class frmSettings
         '
         Me.lblProgrammkopiePfad.Location = New Point(8, 81)
         Me.lblProgrammkopiePfad.Name = "lblProgrammkopiePfad"
-        Me.lblProgrammkopiePfad.Size = New Size(172, 20)
+        Me.lblProgrammkopiePfad.Size = New Size(200, 20)
         Me.lblProgrammkopiePfad.TabIndex = 42
         Me.lblProgrammkopiePfad.Text = "ProgrammkopiePfad_"
         '
@@ -531,73 +531,73 @@ Partial Class frmSettings
         Me.tbxProgrammkopiePfad.BackColor = Color.FromArgb(CType(CType(63, Byte), Integer), CType(CType(83, Byte), Integer), CType(CType(90, Byte), Integer))
         Me.tbxProgrammkopiePfad.BorderStyle = BorderStyle.FixedSingle
         Me.tbxProgrammkopiePfad.ForeColor = Color.White
-        Me.tbxProgrammkopiePfad.Location = New Point(185, 78)
+        Me.tbxProgrammkopiePfad.Location = New Point(210, 78)
         Me.tbxProgrammkopiePfad.Name = "tbxProgrammkopiePfad"
-        Me.tbxProgrammkopiePfad.Size = New Size(198, 23)
+        Me.tbxProgrammkopiePfad.Size = New Size(173, 23)
         Me.tbxProgrammkopiePfad.TabIndex = 43
         '
         'lblName_1
         '
         Me.lblName_1.Location = New Point(8, 109)
         Me.lblName_1.Name = "lblName_1"
-        Me.lblName_1.Size = New Size(172, 20)
+        Me.lblName_1.Size = New Size(200, 20)
         Me.lblName_1.TabIndex = 44
         Me.lblName_1.Text = "Name_1_"
         '
         'cbxName_1
         '
         Me.cbxName_1.DropDownStyle = ComboBoxStyle.DropDownList
-        Me.cbxName_1.Location = New Point(185, 106)
+        Me.cbxName_1.Location = New Point(210, 106)
         Me.cbxName_1.Name = "cbxName_1"
-        Me.cbxName_1.Size = New Size(198, 23)
+        Me.cbxName_1.Size = New Size(173, 23)
         Me.cbxName_1.TabIndex = 45
         '
         'lblName_2
         '
         Me.lblName_2.Location = New Point(8, 137)
         Me.lblName_2.Name = "lblName_2"
-        Me.lblName_2.Size = New Size(172, 20)
+        Me.lblName_2.Size = New Size(200, 20)
         Me.lblName_2.TabIndex = 46
         Me.lblName_2.Text = "Name_2_"
         '
         'cbxName_2
         '
         Me.cbxName_2.DropDownStyle = ComboBoxStyle.DropDownList
-        Me.cbxName_2.Location = New Point(185, 134)
+        Me.cbxName_2.Location = New Point(210, 134)
         Me.cbxName_2.Name = "cbxName_2"
-        Me.cbxName_2.Size = New Size(198, 23)
+        Me.cbxName_2.Size = New Size(173, 23)
         Me.cbxName_2.TabIndex = 47
         '
         'lblName_3
         '
         Me.lblName_3.Location = New Point(8, 165)
         Me.lblName_3.Name = "lblName_3"
-        Me.lblName_3.Size = New Size(172, 20)
+        Me.lblName_3.Size = New Size(200, 20)
         Me.lblName_3.TabIndex = 48
         Me.lblName_3.Text = "Name_3_"
         '
         'cbxName_3
         '
         Me.cbxName_3.DropDownStyle = ComboBoxStyle.DropDownList
-        Me.cbxName_3.Location = New Point(185, 162)
+        Me.cbxName_3.Location = New Point(210, 162)
         Me.cbxName_3.Name = "cbxName_3"
-        Me.cbxName_3.Size = New Size(198, 23)
+        Me.cbxName_3.Size = New Size(173, 23)
         Me.cbxName_3.TabIndex = 49
         '
         'lblName_4
         '
         Me.lblName_4.Location = New Point(8, 193)
         Me.lblName_4.Name = "lblName_4"
-        Me.lblName_4.Size = New Size(172, 20)
+        Me.lblName_4.Size = New Size(200, 20)
         Me.lblName_4.TabIndex = 50
         Me.lblName_4.Text = "Name_4_"
         '
         'cbxName_4
         '
         Me.cbxName_4.DropDownStyle = ComboBoxStyle.DropDownList
-        Me.cbxName_4.Location = New Point(185, 190)
+        Me.cbxName_4.Location = New Point(210, 190)
         Me.cbxName_4.Name = "cbxName_4"
-        Me.cbxName_4.Size = New Size(198, 23)
+        Me.cbxName_4.Size = New Size(173, 23)
         Me.cbxName_4.TabIndex = 51
         '
         'butOK

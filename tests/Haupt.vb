@@ -105,10 +105,22 @@ Friend NotInheritable Class Haupt
     End Sub
 
     ''' <summary>Raises a click, double click or key on the program's controls, as the user does.</summary>
-    Friend Sub Raise(Target As Object, Handler As String, Optional Args As EventArgs = Nothing)
+    Friend Sub Raise(Target As Object, Handler As String, Optional Args As EventArgs = Nothing, Optional Wait As Boolean = True)
         Dim Arguments As EventArgs = If(Args, EventArgs.Empty)
-        Run(Sub() Target.GetType().GetMethod(Handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {Arguments.GetType()}, Nothing).Invoke(Target, {Arguments}))
+        Dim Action As Action = Sub() Target.GetType().GetMethod(Handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {Arguments.GetType()}, Nothing).Invoke(Target, {Arguments})
+        If Wait Then Run(Action) Else Post(Action)
     End Sub
+
+    ''' <summary>Clicks a menu item that opens a dialog, and gives the dialog once it is shown.</summary>
+    Friend Function Open(Of T As Form)(Item As ToolStripMenuItem) As T
+        Raise(Item, "OnClick", Wait:=False)
+        Dim Dialog As T = Nothing
+        WaitFor(Function()
+                    Dialog = Run(Function() Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible))
+                    Return Dialog IsNot Nothing
+                End Function)
+        Return Dialog
+    End Function
 
     ''' <summary>Closes the connection as the program's exit does and waits for its listener to end.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
