@@ -29,6 +29,16 @@ Public Class PalletTests
         Haupt.WaitFor(Function() Server.Received.Contains("ONLINE"))
     End Sub
 
+    ''' <summary>Starts, sends the pallet manager's line and waits for the end of the pallet.</summary>
+    Private Shared Sub Measure(Haupt As Haupt, Server As PalletManager, Line As String)
+        Start(Haupt, Server)
+        Server.Send(Line)
+        Haupt.WaitFor(Function() Server.Received.Contains("MEND"))
+    End Sub
+
+    ''' <summary>The assignments of the two nests of PAL1, in the dated copies of the part program.</summary>
+    Private Shared ReadOnly BothNests As String() = {"ASSIGNMENT PART_NO = ""4711"" ASSIGNMENT ORDER_NO = ""A1""", "ASSIGNMENT PART_NO = ""4712"" ASSIGNMENT ORDER_NO = ""A2"""}
+
     ''' <summary>The values of the assignments in the dated copies of the part program, oldest first.</summary>
     Private Shared Function Copies(Programs As String) As String()
         Return Directory.GetFiles(Programs & "PRG1", "*____CopyOf_PRG1.PRG", SearchOption.AllDirectories).OrderBy(Function(f) f).
@@ -63,10 +73,8 @@ Public Class PalletTests
     Public Sub PalletFromXmlFileRunsEachNestWithItsValuesThenSendsMend()
         Using Server As New PalletManager(), Haupt As New Haupt()
             Dim Programs As String = Cell(Haupt, Server)
-            Start(Haupt, Server)
-            Server.Send("MSRPAL PAL1")
-            Haupt.WaitFor(Function() Server.Received.Contains("MEND"))
-            Assert.Equal({"ASSIGNMENT PART_NO = ""4711"" ASSIGNMENT ORDER_NO = ""A1""", "ASSIGNMENT PART_NO = ""4712"" ASSIGNMENT ORDER_NO = ""A2"""}, Copies(Programs))
+            Measure(Haupt, Server, "MSRPAL PAL1")
+            Assert.Equal(BothNests, Copies(Programs))
         End Using
     End Sub
 
@@ -76,10 +84,8 @@ Public Class PalletTests
             Dim Programs As String = Cell(Haupt, Server)
             File.WriteAllText(Haupt.Folder & "PAL1.XML", "<Pallet><N_1><Program v=""PRG1""/><Part v=""4711""/><Order v=""A1""/></N_1>" &
                                                          "<N_2><Program v=""PRG1""/><Part v=""4712""/><Order v=""A2""/></N_2></Pallet>")
-            Start(Haupt, Server)
-            Server.Send("MSRPAL PAL1")
-            Haupt.WaitFor(Function() Server.Received.Contains("MEND"))
-            Assert.Equal({"ASSIGNMENT PART_NO = ""4711"" ASSIGNMENT ORDER_NO = ""A1""", "ASSIGNMENT PART_NO = ""4712"" ASSIGNMENT ORDER_NO = ""A2"""}, Copies(Programs))
+            Measure(Haupt, Server, "MSRPAL PAL1")
+            Assert.Equal(BothNests, Copies(Programs))
         End Using
     End Sub
 
@@ -112,10 +118,8 @@ Public Class PalletTests
         Using Server As New PalletManager(), Haupt As New Haupt()
             Dim Programs As String = Cell(Haupt, Server)
             APPSettings.PartDataFrom = "String"
-            Start(Haupt, Server)
-            Server.Send("N_1|PRG1|4711|A1|N_2|PRG1|4712|A2")
-            Haupt.WaitFor(Function() Server.Received.Contains("MEND"))
-            Assert.Equal({"ASSIGNMENT PART_NO = ""4711"" ASSIGNMENT ORDER_NO = ""A1""", "ASSIGNMENT PART_NO = ""4712"" ASSIGNMENT ORDER_NO = ""A2"""}, Copies(Programs))
+            Measure(Haupt, Server, "N_1|PRG1|4711|A1|N_2|PRG1|4712|A2")
+            Assert.Equal(BothNests, Copies(Programs))
         End Using
     End Sub
 
@@ -126,9 +130,7 @@ Public Class PalletTests
             File.WriteAllText(Haupt.Folder & "PAL1.XML", "<Pallet><N_1><Program>p-100</Program><Part>4711</Part><Order>A1</Order></N_1></Pallet>")
             APPSettings.UseProgrammMapping = True
             APPSettings.Mapping.Add(New Mapping_ With {.ProgramID = "P-100", .Resource = Programs & "PRG1.PRG"})
-            Start(Haupt, Server)
-            Server.Send("PAL1")
-            Haupt.WaitFor(Function() Server.Received.Contains("MEND"))
+            Measure(Haupt, Server, "PAL1")
             Assert.Equal({"ASSIGNMENT PART_NO = ""4711"" ASSIGNMENT ORDER_NO = ""A1"""}, Copies(Programs))
         End Using
     End Sub
