@@ -70,10 +70,14 @@ Friend NotInheritable Class Haupt
     ''' <summary>The communication log of today.</summary>
     Friend ReadOnly Property Log As String
         Get
-            Dim LogFile As String = Folder & "Communication/" & Date.Today.ToOADate() & ".txt"
-            Return If(File.Exists(LogFile), File.ReadAllText(LogFile), "")
+            Return LogOf(Folder)
         End Get
     End Property
+
+    Friend Shared Function LogOf(Folder As String) As String
+        Dim LogFile As String = Folder & "Communication/" & Date.Today.ToOADate() & ".txt"
+        Return If(File.Exists(LogFile), File.ReadAllText(LogFile), "")
+    End Function
 
     Friend Shared Sub WaitFor(Condition As Func(Of Boolean), Optional Seconds As Integer = 60)
         Dim Until As Date = Date.Now.AddSeconds(Seconds)

@@ -137,7 +137,7 @@ Public Class ScreensTests
             End Using
             Assert.Contains("<NestKnotenName>Nest</NestKnotenName>", File.ReadAllText(Folder & "PCDMIS_To_Pallet_Manager.ini"))
             Assert.Contains("<ProgramID>P-100</ProgramID>", File.ReadAllText(Folder & "MyMappingList.txt"))
-            Assert.Matches("To pallet Manager=OFFLINE\s+\S+\s+\S+\s+Close application", File.ReadAllText(Folder & "Communication/" & Date.Today.ToOADate() & ".txt"))
+            Assert.Matches("To pallet Manager=OFFLINE\s+\S+\s+\S+\s+Close application", Haupt.LogOf(Folder))
             Assert.Equal({"ONLINE"}, Server.Received)
         End Using
     End Sub

@@ -140,7 +140,7 @@ Public Class PartProgram
     End Property
 
     Public Function Save() As Boolean
-        File.WriteAllLines(FullName, Commands.Items.Select(Function(c) (c.Type.ToString() & " " & c.Text).Trim()))
+        File.WriteAllLines(FullName, Commands.Items.Select(Function(c) c.Line))
         Return True
     End Function
 
@@ -174,7 +174,7 @@ Public Class PartProgram
     Private Sub Report(How As String)
         Dim Ran = Commands.Items.Where(Function(c) c.Marked).ToList()
         If Ran.Count = 0 Then Ran = Commands.Items
-        Console.WriteLine("PCDLRN stand-in: " & How & " " & Name & ": " & String.Join("; ", Ran.Select(Function(c) (c.Type.ToString() & " " & c.Text).Trim())))
+        Console.WriteLine("PCDLRN stand-in: " & How & " " & Name & ": " & String.Join("; ", Ran.Select(Function(c) c.Line)))
     End Sub
 End Class
 
@@ -209,6 +209,13 @@ Public Class Command
         Me.Parent = Parent
         Me.Type = Type
     End Sub
+
+    ''' <summary>The command as a line of the part program file.</summary>
+    Friend ReadOnly Property Line As String
+        Get
+            Return (Type.ToString() & " " & Text).Trim()
+        End Get
+    End Property
 
     Public ReadOnly Property ID As String
         Get
