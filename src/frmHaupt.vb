@@ -1800,6 +1800,9 @@ Public Class frmHaupt
         End Try
     End Function
 
+    ' The listening thread and the UI thread both write the log, through the same file number.
+    Private Shared ReadOnly CommunicationFileLock As New Object
+
     Public Function PrintCommDebugFile(InfoString As String) As Boolean
         Try
 
@@ -1838,9 +1841,11 @@ Public Class frmHaupt
 
             If APPSettings.WriteCommunicationFile Then
                 Dim PfadUndFile As String = APPSettings.FolderAlleUserEinstellungen & "Communication\" & Date.Today().ToOADate & ".txt"
-                FileOpen(1, PfadUndFile, OpenMode.Append)
-                PrintLine(1, TimeOutputInFile + "  " + TimeOutputOnScreen + "     " + InfoString)
-                FileClose(1)
+                SyncLock CommunicationFileLock
+                    FileOpen(1, PfadUndFile, OpenMode.Append)
+                    PrintLine(1, TimeOutputInFile + "  " + TimeOutputOnScreen + "     " + InfoString)
+                    FileClose(1)
+                End SyncLock
 
             End If
 
