@@ -16,21 +16,42 @@ Friend NotInheritable Class Haupt
     ''' <summary>One UI thread for all tests: under Mono a message loop ends only once in a process.</summary>
     Private Shared ReadOnly Ui As Control = UiThread()
 
+    ''' <summary>
+    ''' Xvfb resets once its last client has left and refuses connections while it does. GDI+ opens
+    ''' and closes a display connection before WinForms opens its own, so this host holds one first.
+    ''' </summary>
+    <Runtime.InteropServices.DllImport("libX11.so.6")>
+    Private Shared Function XOpenDisplay(Name As IntPtr) As IntPtr
+    End Function
+
     Private Shared Function UiThread() As Control
+        XOpenDisplay(IntPtr.Zero)
         Dim Ready As New ManualResetEventSlim
         Dim Invoker As Control = Nothing
+        Dim Failed As Exception = Nothing
         Dim MessageLoop As New Thread(Sub()
-                                          Invoker = New Control()
-                                          Invoker.CreateControl()
-                                          Ready.Set()
-                                          Application.Run()
+                                          Try
+                                              Invoker = New Control()
+                                              Invoker.CreateControl()
+                                          Catch ex As Exception
+                                              Failed = ex
+                                          Finally
+                                              Ready.Set()
+                                          End Try
+                                          If Failed Is Nothing Then Application.Run()
                                       End Sub)
         MessageLoop.SetApartmentState(ApartmentState.STA)
         MessageLoop.IsBackground = True
         MessageLoop.Start()
         Ready.Wait()
+        If Failed IsNot Nothing Then Throw New InvalidOperationException("The UI thread could not start: " & Failed.ToString(), Failed)
         Return Invoker
     End Function
+
+    ''' <summary>Opens this test host's display connection, before a child test host comes and goes.</summary>
+    Friend Shared Sub HoldDisplay()
+        Ui.Invoke(New Action(Sub() Return))
+    End Sub
 
     Friend Sub New(Optional Settings As Action = Nothing)
         Directory.CreateDirectory(Folder & "Communication")
@@ -59,18 +80,21 @@ Friend NotInheritable Class Haupt
     End Sub
 
     ''' <summary>Runs on the UI thread without waiting, for what shows a message box there.</summary>
-    Friend Sub Post(Action As Action)
-        Ui.BeginInvoke(Action)
-    End Sub
+    Friend Function Post(Action As Action) As IAsyncResult
+        Return Ui.BeginInvoke(Action)
+    End Function
 
     Friend Function Run(Of T)(Func As Func(Of T)) As T
         Return CType(Ui.Invoke(Func), T)
     End Function
 
-    ''' <summary>The communication log of today.</summary>
+    ''' <summary>
+    ''' The communication log of today, read on the UI thread: the program holds it locked while it
+    ''' writes, and a reader between would make the program's own write fail.
+    ''' </summary>
     Friend ReadOnly Property Log As String
         Get
-            Return LogOf(Folder)
+            Return Run(Function() LogOf(Folder))
         End Get
     End Property
 
@@ -82,7 +106,8 @@ Friend NotInheritable Class Haupt
     Friend Shared Sub WaitFor(Condition As Func(Of Boolean), Optional Seconds As Integer = 60)
         Dim Until As Date = Date.Now.AddSeconds(Seconds)
         Do Until Condition()
-            Assert.True(Date.Now < Until, "timed out")
+            ' Names what stands open, with the text of Mono's message boxes (an error box holds the stack trace).
+            If Date.Now >= Until Then Assert.Fail("timed out; open: " & String.Join(" | ", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.Text & " " & CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(f)))))
             Thread.Sleep(100)
         Loop
     End Sub

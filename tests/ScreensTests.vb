@@ -125,15 +125,19 @@ Public Class ScreensTests
             End Using
             Return
         End If
+        Haupt.HoldDisplay()
         Folder = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName()) & "/"
         Directory.CreateDirectory(Folder & "Communication")
         Using Server As New PalletManager()
-            Dim Child As New ProcessStartInfo("dotnet", "test """ & AppDomain.CurrentDomain.BaseDirectory & "/PCDMISToPalletManager.Tests.dll"" --filter FullyQualifiedName~FileExitSaves") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+            Dim Child As New ProcessStartInfo("dotnet", "test """ & AppDomain.CurrentDomain.BaseDirectory & "/PCDMISToPalletManager.Tests.dll"" --filter FullyQualifiedName~FileExitSaves") With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
             Child.EnvironmentVariables("EXIT_FOLDER") = Folder
             Child.EnvironmentVariables("EXIT_PORT") = Server.Port
             Using Running As Process = Process.Start(Child)
-                Running.StandardOutput.ReadToEnd()
-                Running.WaitForExit()
+                ' The child's run always ends "aborted": End stops its test host.
+                Dim Output = Running.StandardOutput.ReadToEndAsync(), Errors = Running.StandardError.ReadToEndAsync()
+                Dim Ended As Boolean = Running.WaitForExit(120000)
+                If Not Ended Then Running.Kill()
+                Assert.True(Ended AndAlso File.Exists(Folder & "PCDMIS_To_Pallet_Manager.ini"), "The child test run " & If(Ended AndAlso Output.Wait(10000) AndAlso Errors.Wait(10000), "said: " & Output.Result & Errors.Result, "did not end"))
             End Using
             Assert.Contains("<NestKnotenName>Nest</NestKnotenName>", File.ReadAllText(Folder & "PCDMIS_To_Pallet_Manager.ini"))
             Assert.Contains("<ProgramID>P-100</ProgramID>", File.ReadAllText(Folder & "MyMappingList.txt"))
@@ -145,10 +149,12 @@ Public Class ScreensTests
     <Fact>
     Public Sub ErrorIsShownAndWrittenToTheErrorLog()
         Using Haupt As New Haupt()
-            Haupt.Post(Sub() ValuesFromString("4711|N_1|4712"))
+            Dim Reading As IAsyncResult = Haupt.Post(Sub() ValuesFromString("4711|N_1|4712"))
             Haupt.Confirm("Lesefehler")
-            Haupt.WaitFor(Function() File.Exists(Haupt.Folder & "Debug.txt") AndAlso File.ReadAllText(Haupt.Folder & "Debug.txt").Contains("ValuesFromString"))
-            Assert.Contains("PCDMIS To Pallet Manager          Version 1.0.0.0", File.ReadAllText(Haupt.Folder & "Debug.txt"))
+            Haupt.WaitFor(Function() Reading.IsCompleted)
+            Dim Written As String = File.ReadAllText(Haupt.Folder & "Debug.txt")
+            Assert.Contains("ValuesFromString", Written)
+            Assert.Contains("PCDMIS To Pallet Manager          Version 1.0.0.0", Written)
         End Using
     End Sub
 
