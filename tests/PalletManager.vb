@@ -55,7 +55,9 @@ Friend NotInheritable Class PalletManager
         End Get
     End Property
 
+    ''' <summary>Sends once the program's connection has been accepted.</summary>
     Friend Sub Send(Line As String)
+        Haupt.WaitFor(Function() Writer IsNot Nothing)
         Writer.WriteLine(Line)
     End Sub
 

@@ -95,9 +95,11 @@ Public Class PalletTests
             Cell(Haupt, Server)
             Haupt.Show()
             Haupt.Run(Sub() Haupt.Form.StartConnectingAsClient("127.0.0.1", Server.Port))
+            APPSettings.NestNummer = -1
             Server.Send("MSRPAL PAL9")
             Haupt.Confirm("Die XML-Datei existiert nicht")
-            Threading.Thread.Sleep(2000)
+            ' The listener sets NestNummer to 0 once it has dealt with the line; a second box would come before.
+            Haupt.WaitFor(Function() APPSettings.NestNummer = 0 OrElse Haupt.Run(Function() Application.OpenForms.Count) > 1)
             Assert.Equal({Haupt.Form.Text}, Haupt.Run(Function() Application.OpenForms.Cast(Of Form)().Select(Function(f) f.Text).ToArray()))
             Assert.Equal("Verbunden", Haupt.Form.TCPIPStatus.Text)
         End Using
@@ -143,7 +145,8 @@ Public Class PalletTests
             Start(Haupt, Server)
             Server.Send("MSRPAL PAL1")
             Haupt.Confirm("Teileprogramm fehlt")
-            Threading.Thread.Sleep(3000)
+            Haupt.Run(Sub() Return) ' after the timer's tick that showed the box
+            Assert.False(Haupt.Form.TimerProgramStart.Enabled OrElse Haupt.Form.TimerProgrammEnde.Enabled)
             Assert.DoesNotContain("Start part program", Haupt.Log)
             Assert.DoesNotContain("MEND", Server.Received)
         End Using
