@@ -130,7 +130,24 @@ Friend NotInheritable Class Haupt
                     Box = Run(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Text = Caption))
                     Return Box IsNot Nothing
                 End Function)
-        Box.Invoke(Sub() Box.Close())
+        EndModal(Box)
+    End Sub
+
+    ''' <summary>
+    ''' Ends a message box or dialog (closes it, or runs Ending, as the user does) and waits until its
+    ''' modal loop has handed back to the code that showed it. Mono runs an Invoke inside the loop's
+    ''' wait for the next message and looks for the loop's end only once that wait returns, which a
+    ''' timer on the window's thread makes it do; until then the program's code after the box stood
+    ''' still while the tests went on, and ran later against another test's form.
+    ''' </summary>
+    Friend Shared Sub EndModal(Window As Form, Optional Ending As Action = Nothing)
+        Window.Invoke(Sub()
+                          If Ending Is Nothing Then Window.Close() Else Ending()
+                          Dim Wake As New System.Windows.Forms.Timer With {.Interval = 1}
+                          AddHandler Wake.Tick, Sub() Wake.Dispose()
+                          Wake.Start()
+                      End Sub)
+        WaitFor(Function() Not Window.Modal)
     End Sub
 
     ''' <summary>Raises a click, double click or key on the program's controls, as the user does.</summary>

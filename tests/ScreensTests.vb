@@ -6,15 +6,15 @@ Public Class ScreensTests
             Haupt.Show()
             Dim Dialog As frmSettings = Haupt.Open(Of frmSettings)(Haupt.Form.MenueEinstellungen)
             Assert.False(Haupt.Form.Visible)
-            Haupt.Run(Sub()
-                          Dialog.tbxNestKnotenName.Text = "Nest"
-                          Dialog.nudShutDownCounter.Value = 9
-                          Dialog.chkUseProgrammMapping.Checked = True
-                          Dialog.dgvArguments.Rows.Add("Part", "PART_NO")
-                          Dialog.cbxName_1.SelectedIndex = 1
-                          Dialog.cbxName_2.SelectedIndex = 0
-                          Dialog.butOK.PerformClick()
-                      End Sub)
+            Haupt.EndModal(Dialog, Sub()
+                                       Dialog.tbxNestKnotenName.Text = "Nest"
+                                       Dialog.nudShutDownCounter.Value = 9
+                                       Dialog.chkUseProgrammMapping.Checked = True
+                                       Dialog.dgvArguments.Rows.Add("Part", "PART_NO")
+                                       Dialog.cbxName_1.SelectedIndex = 1
+                                       Dialog.cbxName_2.SelectedIndex = 0
+                                       Dialog.butOK.PerformClick()
+                                   End Sub)
             Haupt.WaitFor(Function() Haupt.Form.Visible)
             Dim Expect = Sub()
                              With APPSettings
@@ -36,10 +36,10 @@ Public Class ScreensTests
             Expect()
 
             Dialog = Haupt.Open(Of frmSettings)(Haupt.Form.MenueEinstellungen)
-            Haupt.Run(Sub()
-                          Dialog.tbxNestKnotenName.Text = "Other"
-                          Dialog.butCancel.PerformClick()
-                      End Sub)
+            Haupt.EndModal(Dialog, Sub()
+                                       Dialog.tbxNestKnotenName.Text = "Other"
+                                       Dialog.butCancel.PerformClick()
+                                   End Sub)
             Haupt.WaitFor(Function() Haupt.Form.Visible)
             Assert.Equal("Nest", APPSettings.NestKnotenName)
         End Using
@@ -79,7 +79,7 @@ Public Class ScreensTests
             Haupt.Confirm("<P-100> gibt es schon")
             Haupt.WaitFor(Function() CStr(Haupt.Run(Function() Dialog.dgvProgrammMapping.Rows(1).Cells(0).Value)) = "P-200")
             Edit(0, "P-150")
-            Haupt.Run(Sub() Dialog.butOK.PerformClick())
+            Haupt.EndModal(Dialog, Sub() Dialog.butOK.PerformClick())
             Haupt.WaitFor(Function() Haupt.Form.Visible)
             Assert.Equal({"P-150=/prg/A.PRG", "P-200=/prg/B.PRG"}, APPSettings.Mapping.Select(Function(m) m.ProgramID & "=" & m.Resource))
             Haupt.Run(Sub() SaveMappingList())
@@ -96,7 +96,7 @@ Public Class ScreensTests
             Haupt.Show()
             Dim Info As frmInfo = Haupt.Open(Of frmInfo)(Haupt.Form.MenuInfoUeber)
             Assert.Equal({"Info", "Lizenz für", "Customer", "unbegrenzt", "Standard", "Dauerlizenz"}, {Info.Text, Info.Label1.Text, Info.lbl_Kunde.Text, Info.Lbl_Datum.Text, Info.lbl_LizenzUmfang.Text, Info.Lbl_art.Text})
-            Haupt.Run(Sub() Info.OKButton.PerformClick())
+            Haupt.EndModal(Info, Sub() Info.OKButton.PerformClick())
             Haupt.WaitFor(Function() Haupt.Form.Visible)
         End Using
     End Sub
