@@ -172,7 +172,8 @@ Public Class PalletTests
         Using Server As New PalletManager(), Haupt As New Haupt()
             Haupt.Run(Sub() Haupt.Form.StartConnectingAsClient("127.0.0.1", Server.Port))
             Server.Send("ABORT")
-            Haupt.WaitFor(Function() Haupt.Form.TCPIPStatus.Text = "Nicht verbunden")
+            ' Read on the UI thread, where the program sets the status and then disables the box.
+            Haupt.WaitFor(Function() Haupt.Run(Function() Haupt.Form.TCPIPStatus.Text) = "Nicht verbunden")
             Assert.False(Haupt.Form.tbxManCommand.Enabled)
         End Using
     End Sub
