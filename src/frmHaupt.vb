@@ -1704,6 +1704,8 @@ Public Class frmHaupt
 
             While client.Connected
                 Dim TCPIPDat As String = Receive()
+                ' Nothing is the end of the stream: the server has closed the connection.
+                If TCPIPDat Is Nothing Then client.Close()
 
                 If Not TCPIPDat = "" Then PrintCommDebugFile("Received from SERVER=" + TCPIPDat)
 

@@ -61,6 +61,11 @@ Friend NotInheritable Class PalletManager
         Writer.WriteLine(Line)
     End Sub
 
+    ''' <summary>Closes the last connection, as a pallet manager that goes away does.</summary>
+    Friend Sub CloseConnection()
+        Writer.Close()
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Listener.Stop()
     End Sub

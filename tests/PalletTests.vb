@@ -66,6 +66,10 @@ Public Class PalletTests
             Assert.Equal("Nicht verbunden", Haupt.Form.TCPIPStatus.Text)
             Haupt.Raise(Haupt.Form.MenuAmpel, "OnDoubleClick")
             Haupt.WaitFor(Function() Server.Received.Count(Function(l) l = "ONLINE") = 2)
+            Server.CloseConnection()
+            Haupt.WaitFor(Function() Haupt.Run(Function() Haupt.Form.TCPIPStatus.Text) = "Nicht verbunden")
+            Haupt.Raise(Haupt.Form.MenuAmpel, "OnDoubleClick")
+            Haupt.WaitFor(Function() Server.Received.Count(Function(l) l = "ONLINE") = 3)
         End Using
     End Sub
 
