@@ -1599,6 +1599,8 @@ Public Class frmHaupt
                                   PCD.Part.Quit()
                                   Threading.Thread.Sleep(1000)
                                   PCD.Part = Nothing
+                                  Menue.Enabled = True
+                                  tbxManCommand.Enabled = True
 
                               End Sub)
                 Else
@@ -1606,6 +1608,8 @@ Public Class frmHaupt
                     PCD.Part.Quit()
                     Threading.Thread.Sleep(1000)
                     PCD.Part = Nothing
+                    Menue.Enabled = True
+                    tbxManCommand.Enabled = True
 
                 End If
 

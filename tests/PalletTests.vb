@@ -163,11 +163,14 @@ Public Class PalletTests
             Start(Haupt, Server)
             Haupt.Run(Sub()
                           PCD.Part = PCD.App.PartPrograms.Open(Programs & "PRG1.PRG", "CMM1")
+                          Haupt.Form.Menue.Enabled = False ' as the run's start leaves them
+                          Haupt.Form.tbxManCommand.Enabled = False
                           GetType(frmHaupt).GetMethod("PCD_Events_OnEndExecution", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Haupt.Form, {PCD.Part, 2})
                       End Sub)
             Haupt.WaitFor(Function() Haupt.Log.Contains("Part program run abort"))
             Assert.Equal(0, PCD.App.PartPrograms.Count)
             Assert.Null(PCD.Part)
+            Assert.Equal({True, True}, Haupt.Run(Function() {Haupt.Form.Menue.Enabled, Haupt.Form.tbxManCommand.Enabled}))
         End Using
     End Sub
 
