@@ -240,8 +240,8 @@ Public Class frmProgramMapping
     Private Sub butOK_Click(sender As Object, e As EventArgs) Handles butOK.Click
         Try
             With dgvProgrammMapping
-                ' If only the new-row is left, the saved mapping is not reset and stays as it was.
-                If .RowCount > 1 Then
+                ' If only the new-row is left, the saved mapping is reset to an empty list.
+                If .RowCount > 0 Then
                     'Mapping zurücksetzen
                     APPSettings.Mapping = New List(Of Mapping_)
                     Dim Temp As Mapping_ = Nothing

@@ -86,6 +86,15 @@ Public Class ScreensTests
             Dim Saved As New Xml.XmlDocument
             Saved.Load(Haupt.Folder & "MyMappingList.txt")
             Assert.Equal("P-200=/prg/B.PRG", Saved.SelectSingleNode("/ApplicationSettings/Mapping/ProgramID[2]").InnerText & "=" & Saved.SelectSingleNode("/ApplicationSettings/Mapping/Resource[2]").InnerText)
+
+            Dialog = Haupt.Open(Of frmProgramMapping)(Haupt.Form.MenueMapping)
+            Haupt.EndModal(Dialog, Sub()
+                                       Dialog.dgvProgrammMapping.Rows.RemoveAt(0)
+                                       Dialog.dgvProgrammMapping.Rows.RemoveAt(0)
+                                       Dialog.butOK.PerformClick()
+                                   End Sub)
+            Haupt.WaitFor(Function() Haupt.Form.Visible)
+            Assert.Empty(APPSettings.Mapping)
         End Using
     End Sub
 
