@@ -94,9 +94,9 @@ Module modIniDateien
                     If System.IO.File.Exists(APPSettings.FolderAlleUserEinstellungen & "Loops.dat") = True Then
                         Freigeben = FreeFile()
                         FileOpen(Freigeben, APPSettings.FolderAlleUserEinstellungen & "Loops.dat", OpenMode.Input)
-                        ' An empty Loops.dat makes LineInput throw. That skips FileClose and every
-                        ' setting read after this point.
-                        Dim Loops As String = LineInput(Freigeben)
+                        ' An empty Loops.dat has no line to read and counts as text that is not
+                        ' numeric.
+                        Dim Loops As String = If(EOF(Freigeben), "", LineInput(Freigeben))
                         If IsNumeric(Trim(Loops)) = True Then
                             ' CLng rounds half to even before the integer division, so "12.5"
                             ' gives 12 and "37" gives 37. Text that is not numeric falls back to

@@ -41,6 +41,9 @@ Public Class SettingsTests
         Using Haupt As New Haupt(Sub() File.WriteAllText(APPSettings.FolderAlleUserEinstellungen & "Loops.dat", "12.5" & vbCrLf))
             Assert.Equal(12, APPSettings.ShutDownCounter)
         End Using
+        Using Haupt As New Haupt(Sub() File.WriteAllText(APPSettings.FolderAlleUserEinstellungen & "Loops.dat", ""))
+            Assert.Equal({"100", "N_"}, {CStr(APPSettings.ShutDownCounter), APPSettings.NestKnotenName})
+        End Using
     End Sub
 
 End Class
