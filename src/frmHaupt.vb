@@ -620,7 +620,7 @@ Public Class frmHaupt
             TCPIPStatusObject.Text = Language_Strings_For_Menu.Item(12)
             Dim Result As Boolean = RunningPCDMIS()
 
-            If Not IsNothing(Result) Then
+            If Result Then
                 If Not PCD.App.Visible Then
                     PCD.App.Visible = True
                 End If
