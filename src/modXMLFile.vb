@@ -33,7 +33,8 @@ Module modXMLFile
                 FirstNest = New Nest
                 FirstAreaOfNest = New Area
 
-                With New Xml.XmlTextReader(XMLFileName)
+                Using Reader As New Xml.XmlTextReader(XMLFileName)
+                With Reader
                     ' With no resolver, external DTDs and entities referenced by the file are not
                     ' loaded.
                     .XmlResolver = Nothing
@@ -100,6 +101,7 @@ Module modXMLFile
 
                     .Close()
                 End With
+                End Using
                 Return DataList
             Else
                 ' A missing file shows a message, sets the status back to connected and returns an
