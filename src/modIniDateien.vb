@@ -106,7 +106,7 @@ Module modIniDateien
                             .ShutDownCounter = 100
                         End If
                         FileClose(Freigeben)
-                        If System.IO.Directory.Exists(APPSettings.FolderAlleUserEinstellungen) = False Then
+                        If System.IO.Directory.Exists(APPSettings.FolderAlleUserEinstellungen) = True Then
                             If MyUserAccessRights.DirectoryPermissionsExist(APPSettings.FolderAlleUserEinstellungen, APPSettings.FolderAlleUserEinstellungen & "Loops.dat", "FileDelete") = True Then
                                 System.IO.File.Delete(APPSettings.FolderAlleUserEinstellungen & "Loops.dat")
                             End If
