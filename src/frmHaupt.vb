@@ -1761,13 +1761,13 @@ Public Class frmHaupt
                                 If DateiLiegtImOrdner(APPSettings.XMLStartFilePath, MyXMLFileName) Then
                                     APPSettings.ProgramData = modXMLFile.ValuesFromXMLFile(MyXMLFileName)
                                 End If
-                                If APPSettings.ProgramData.Count > 0 Then TCPIPStatusObject.Text = StatusInformations.Recived + " <" & TCPIPDat & ">"
+                                If APPSettings.ProgramData.Count > 0 Then Me.Invoke(Sub() TCPIPStatusObject.Text = StatusInformations.Recived + " <" & TCPIPDat & ">")
 
                             Case "String"
 
                                 APPSettings.ProgramData = New List(Of modXMLFile.Nest)
                                 APPSettings.ProgramData = modXMLFile.ValuesFromString(TCPIPDat)
-                                If APPSettings.ProgramData.Count > 0 Then TCPIPStatusObject.Text = StatusInformations.Recived
+                                If APPSettings.ProgramData.Count > 0 Then Me.Invoke(Sub() TCPIPStatusObject.Text = StatusInformations.Recived)
 
                         End Select
 
