@@ -751,6 +751,7 @@ Public Class frmHaupt
                 End If
 
             Catch
+                client.Close()
                 InfoConnectityWithPortIsImpossible(Port)
                 TCPIPStatusObject.Text = StatusInformations.NotConected
                 MenuAmpel.BackgroundImage = My.Resources.Resources.CANCEL_SET
