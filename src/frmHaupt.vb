@@ -399,7 +399,6 @@ Public Class frmHaupt
     End Sub
 
     Private Function CreateClearPointPartProgram() As Boolean
-        Const True_ = True
         Try
 
             PCD.Parts = PCD.App.PartPrograms
@@ -462,10 +461,10 @@ Public Class frmHaupt
                 PCD.Part = PCD.Parts.Add(APPSettings.FolderAlleUserEinstellungen & "SafetyPosition.prg", UNITTYPE.INCH, "CMM1", DefaultValue)
                 PCD.Cmds = PCD.Part.Commands
 
-                PCD.Cmd = PCD.Cmds.Add(OBTYPE.MAN_DCC_MODE, True_)
+                PCD.Cmd = PCD.Cmds.Add(OBTYPE.MAN_DCC_MODE, True)
                 PCD.Cmd.SetToggleString(1, ENUM_FIELD_TYPES.MODE_TYPE, 0)
 
-                PCD.Cmd = PCD.Cmds.Add(OBTYPE.MOVE_CLEARPOINT, True_)
+                PCD.Cmd = PCD.Cmds.Add(OBTYPE.MOVE_CLEARPOINT, True)
 
                 Dim AnzahlCMDS = PCD.Cmds.Count
 
@@ -775,8 +774,6 @@ Public Class frmHaupt
     End Sub
 
     Public Function StopConnectingAsClient() As Boolean
-        Const False_ = False
-
         Try
             Try
                 Try
@@ -806,7 +803,7 @@ Public Class frmHaupt
             DebugdateiSchreibenUndSchliessen(ex.StackTrace)
         End Try
 
-        Return False_
+        Return False
     End Function
 
     Public Sub Send(stext As String)
@@ -924,8 +921,6 @@ Public Class frmHaupt
         Return Nothing
 
     End Function
-
-    Const True_ = True
 
     Private Function PartProgram() As String
 
@@ -1340,7 +1335,7 @@ Public Class frmHaupt
 
                     PCD.Part.Close()
                     PCD.Part = Nothing
-                    PrintCommDebugFile("Safety position status=" & True_)
+                    PrintCommDebugFile("Safety position status=" & True)
 
                 Case True
 

@@ -223,8 +223,6 @@ Module modIniDateien
     End Sub
 
     Public Sub CreateNode(ByVal ID As String, ByVal Value As String, ByVal XMLWriter As XmlTextWriter, Optional ByVal DeleteSpace As Boolean = True, Optional ByVal ItemIndex As String = "0")
-        ' Used as the second Case below, so it matches DeleteSpace = True.
-        Dim DeleteSpaceBoolean As Boolean = True
         Try
             With XMLWriter
                 Select Case DeleteSpace
@@ -236,7 +234,7 @@ Module modIniDateien
                             Case Else
                                 .WriteStartElement(ItemIndex, ID) ' der Index wird hinzugefügt (zum suchen später vorhanden)
                         End Select
-                    Case DeleteSpaceBoolean ' Kein Leerzeichen verwenden!
+                    Case True ' Kein Leerzeichen verwenden!
                         ' XML element names cannot contain spaces, so they are removed here; "Part
                         ' Data" becomes "PartData".
                         .WriteStartElement(ID.Replace(" ", ""))

@@ -17,7 +17,6 @@ Module modSprache
     ''' window and the language menu ticks.
     ''' </summary>
     Public Sub SpracheLaden()
-        Const LanguageExample As Boolean = True
         Dim ZeileHere As String = ""
         Dim SprachEntry As String = ""
 
@@ -59,8 +58,7 @@ Module modSprache
 
             ' If resource.dll is missing the lists stay empty. The Item calls in UebersetzungLaden
             ' then throw, and its Catch logs the error.
-            If IO.File.Exists(APPSettings.FolderAlleUserEinstellungen & "LanguageFiles\resource.dll") <> LanguageExample Then
-            Else
+            If IO.File.Exists(APPSettings.FolderAlleUserEinstellungen & "LanguageFiles\resource.dll") Then
                 ' Uses file number 1, which must not be open elsewhere while this loop runs.
                 FileOpen(1, APPSettings.FolderAlleUserEinstellungen & "LanguageFiles\resource.dll", OpenMode.Input)                               ' Reading the Language File of the chosen Language
                 Do Until EOF(1)
@@ -158,13 +156,11 @@ Module modSprache
     End Function
 
     Public Function AktuellerTitel(Optional ByVal BetaVersion As Boolean = False)
-        Const WahrInfoBeta As Boolean = True
-
         Try
             Select Case BetaVersion
                 Case False
                     Return "Version " & Application.ProductVersion
-                Case WahrInfoBeta
+                Case True
                     Return "Version " & Application.ProductVersion & " BETA"
             End Select
         Catch ex As Exception

@@ -21,8 +21,6 @@ Module modXMLFile
 
     Public Function ValuesFromXMLFile(XMLFileName As String) As List(Of Nest)
         Try
-            Const WahrInfoCarriage As Boolean = True
-
             Dim InfoCarriage As Boolean = False
             Dim FirstNest As New Nest
             Dim FirstAreaOfNest As New Area
@@ -44,7 +42,7 @@ Module modXMLFile
                                 ' Once a nest has started, any element whose name does not contain
                                 ' NestKnotenName opens a new area. Any named area still pending is
                                 ' stored first. Elements before the first nest are skipped.
-                                If (Split(.Name, APPSettings.NestKnotenName).Length <= 1) And InfoCarriage = WahrInfoCarriage Then
+                                If (Split(.Name, APPSettings.NestKnotenName).Length <= 1) And InfoCarriage = True Then
                                     If (IsNothing(FirstAreaOfNest.Name)) = False Then
                                         FirstNest.Areas.Add(FirstAreaOfNest)
                                     End If
@@ -82,7 +80,7 @@ Module modXMLFile
                             ' Text completes the current area. Resetting it afterwards stops the
                             ' next element from adding it a second time.
                             Case Xml.XmlNodeType.Text
-                                If InfoCarriage = WahrInfoCarriage Then
+                                If InfoCarriage = True Then
                                     FirstAreaOfNest.Value = .Value
                                     FirstNest.Areas.Add(FirstAreaOfNest)
                                     FirstAreaOfNest = Nothing
