@@ -95,10 +95,10 @@ Public Class frmHaupt
             APPSettings.IsBETAVersion = False
 
             APPSettings.APPPath = System.Windows.Forms.Application.StartupPath & "\"
-            APPSettings.FolderAlleUserEinstellungen = Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData).ToString() & "\" & My.Application.Info.AssemblyName & "\"
+            APPSettings.FolderAlleUserEinstellungen = Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData) & "\" & My.Application.Info.AssemblyName & "\"
             APPSettings.OldFolderAlleUserEinstellungen = APPSettings.FolderAlleUserEinstellungen
 
-            Dim ProgramDataFolder As String = Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData).ToString() & "\"
+            Dim ProgramDataFolder As String = Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData) & "\"
             AllUserSettingsFolder = Nothing
 
             AllUserSettingsFolder = MoveAllUserSettingsFolder()
@@ -287,8 +287,8 @@ Public Class frmHaupt
 
         Dim AllUserSettingsFolder As New MySettingsSettings
 
-        Dim MyFolder As String = Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData).ToString() & "\" & My.Application.Info.AssemblyName & "\"
-        Dim ProgramDataFolder As String = Environment.GetFolderPath(System.Environment.SpecialFolder.CommonDocuments).ToString() & "\Hexagon\"
+        Dim MyFolder As String = Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData) & "\" & My.Application.Info.AssemblyName & "\"
+        Dim ProgramDataFolder As String = Environment.GetFolderPath(System.Environment.SpecialFolder.CommonDocuments) & "\Hexagon\"
         Dim FolderAlleUserEinstellungen As String = ProgramDataFolder & My.Application.Info.AssemblyName & "\"
 
         Try
@@ -360,7 +360,7 @@ Public Class frmHaupt
             DebugdateiSchreibenUndSchliessen(ex.StackTrace)
         End Try
 
-        AllUserSettingsFolder.ProgramDataFolder = Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData).ToString() & "\"
+        AllUserSettingsFolder.ProgramDataFolder = Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData) & "\"
         AllUserSettingsFolder.FolderAlleUserEinstellungen = MyFolder
         AllUserSettingsFolder.OldFolderAlleUserEinstellungen = MyFolder
         Return AllUserSettingsFolder

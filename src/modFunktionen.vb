@@ -13,7 +13,7 @@ Module modFunktionen
         frmHaupt.Hide()
         MessageBox.Show(Fehler, "Error !", MessageBoxButtons.OK, MessageBoxIcon.Error)
         FileOpen(99, APPSettings.FolderAlleUserEinstellungen & "Debug.txt", OpenMode.Append)
-        PrintLine(99, Format(Today, "dd.MM.yyyy").ToString & "    " & Format(TimeOfDay, "HH:mm:ss").ToString & "          " & My.Application.Info.ProductName & "          Version " & My.Application.Info.Version.ToString)
+        PrintLine(99, Format(Today, "dd.MM.yyyy") & "    " & Format(TimeOfDay, "HH:mm:ss") & "          " & My.Application.Info.ProductName & "          Version " & My.Application.Info.Version.ToString)
         PrintLine(99, Fehler)
         FileClose(99)
         frmHaupt.Close()

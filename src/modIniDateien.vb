@@ -130,7 +130,7 @@ Module modIniDateien
                     .ArgumentCounter = CInt(IniRead("Settings", "ArgumentCounter", 0))
                     .VollPartProgramWithPath = CBool(IniRead("Settings", "VollPartProgramWithPath", True))
                     .PartDataFrom = IniRead("Settings", "PartDataFrom", "XMLFile")
-                    .Separator = CStr(IniRead("Settings", "Separator", "|"))
+                    .Separator = IniRead("Settings", "Separator", "|")
                     .ArgumentStringForPartprogramString = IniRead("Settings", "ArgumentStringForPartprogramString", "")
 
                     Dim MyArgument As New Argument
@@ -140,9 +140,9 @@ Module modIniDateien
                         MyArgument.VariablePCDMIS = IniRead("Settings", "Arguments.VariablePCDMIS" & CStr(i), Nothing)
                         .Arguments.Add(MyArgument)
                     Next
-                    .Connecting.TCPIP = CStr(IniRead("Settings", "Connecting.TCPIP", "127.0.0.1"))
-                    .Connecting.Port = CStr(IniRead("Settings", "Connecting.Port", "2012"))
-                    .SendStringOnEndOfPartProgram = CStr(IniRead("Settings", "SendStringOnEndOfPartProgram", "MEND"))
+                    .Connecting.TCPIP = IniRead("Settings", "Connecting.TCPIP", "127.0.0.1")
+                    .Connecting.Port = IniRead("Settings", "Connecting.Port", "2012")
+                    .SendStringOnEndOfPartProgram = IniRead("Settings", "SendStringOnEndOfPartProgram", "MEND")
                     ' CStr(True) gives "True", which CBool accepts. The writer stores booleans the
                     ' same way, so they round-trip.
                     .AlwaysInTheForeground = CBool(IniRead("Settings", "AlwaysInTheForeground", CStr(True)))
@@ -165,10 +165,10 @@ Module modIniDateien
                     .ProgrammkopiePfad = IniRead(MyIniSection, "ProgrammkopiePfad", "")
                     ' CInt then CStr normalises the text, so "07" becomes "7". A value that is not
                     ' numeric throws, which also skips the logging at the end.
-                    .Name_1 = CStr(CInt(IniRead(MyIniSection, "Name_1", CStr(CInt(0)))))
-                    .Name_2 = CStr(CInt(IniRead(MyIniSection, "Name_2", CStr(CInt(0)))))
-                    .Name_3 = CStr(CInt(IniRead(MyIniSection, "Name_3", CStr(CInt(0)))))
-                    .Name_4 = CStr(CInt(IniRead(MyIniSection, "Name_4", CStr(CInt(0)))))
+                    .Name_1 = CStr(CInt(IniRead(MyIniSection, "Name_1", "0")))
+                    .Name_2 = CStr(CInt(IniRead(MyIniSection, "Name_2", "0")))
+                    .Name_3 = CStr(CInt(IniRead(MyIniSection, "Name_3", "0")))
+                    .Name_4 = CStr(CInt(IniRead(MyIniSection, "Name_4", "0")))
 
                 End If
             End With

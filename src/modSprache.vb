@@ -177,7 +177,7 @@ Module modSprache
     Public Sub UebersetzungLaden()
         Try
             With frmHaupt
-                .Text = My.Application.Info.AssemblyName.ToString() & "  " & AktuellerTitel(APPSettings.IsBETAVersion) & "   (" & APPSettings.UsedCPU & ")"
+                .Text = My.Application.Info.AssemblyName & "  " & AktuellerTitel(APPSettings.IsBETAVersion) & "   (" & APPSettings.UsedCPU & ")"
 
                 .MenueDatei.Text = Language_Strings_For_Menu.Item(0)
                 .MenueBeenden.Text = Language_Strings_For_Menu.Item(1)

@@ -123,7 +123,7 @@ Module modXMLFile
         Try
             Abfrage = MsgBox(Language_Strings_For_KommentareFuerMSGBOX.Item(8), MsgBoxStyle.Critical + MsgBoxStyle.SystemModal, Language_Strings_For_KommentareFuerMSGBOX.Item(9))
             FileOpen(99, APPSettings.FolderAlleUserEinstellungen & "Debug.txt", OpenMode.Append)
-            PrintLine(99, Format(Today(), "dd.MM.yyyy").ToString & "    " & Format(TimeOfDay(), "HH:mm:ss").ToString & "          " & My.Application.Info.ProductName & "          Version " & My.Application.Info.Version.ToString)
+            PrintLine(99, Format(Today(), "dd.MM.yyyy") & "    " & Format(TimeOfDay(), "HH:mm:ss") & "          " & My.Application.Info.ProductName & "          Version " & My.Application.Info.Version.ToString)
             PrintLine(99, Fehler)
             FileClose(99)
         Catch ex As Exception
