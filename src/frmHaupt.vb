@@ -28,7 +28,6 @@ Public Class frmHaupt
     Private streamr As StreamReader
     Private client As New TcpClient
     Private t As New System.Threading.Thread(AddressOf Listen)
-    Private Abfrage As Object
     Public TCPIPStatusObject As ToolStripStatusLabel
 
     Dim MyThreadStartPartProgram As New System.Threading.Thread(AddressOf StartPartProgram)
@@ -70,7 +69,7 @@ Public Class frmHaupt
             PcdObjects.DimCmd = Nothing
             PcdObjects.Events = PCD_Events
 
-            Dim Ok As Boolean = MyPCDMIS.ReleasePCDMISObjects(APPSettings.FolderAlleUserEinstellungen, False, PcdObjects)
+            MyPCDMIS.ReleasePCDMISObjects(APPSettings.FolderAlleUserEinstellungen, False, PcdObjects)
 
             End
 
@@ -98,11 +97,9 @@ Public Class frmHaupt
             APPSettings.FolderAlleUserEinstellungen = Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData) & "\" & My.Application.Info.AssemblyName & "\"
             APPSettings.OldFolderAlleUserEinstellungen = APPSettings.FolderAlleUserEinstellungen
 
-            Dim ProgramDataFolder As String = Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData) & "\"
             AllUserSettingsFolder = Nothing
 
             AllUserSettingsFolder = MoveAllUserSettingsFolder()
-            ProgramDataFolder = AllUserSettingsFolder.ProgramDataFolder
             APPSettings.FolderAlleUserEinstellungen = AllUserSettingsFolder.FolderAlleUserEinstellungen
 
             Dim Resultlength As Integer = Split(My.Application.Info.LoadedAssemblies.Item(0).CodeBase, "Framework64").Length
@@ -309,10 +306,9 @@ Public Class frmHaupt
 
                         NachFensterSuchenUndSchliessen(TempFolder1)
 
-                        Dim Ok As Boolean
                         If ProzesGestartet("PCDLRN") Then
                             Dim MyPCDMIS As New PCDMIS
-                            Ok = MyPCDMIS.OpenCloseTemporaryPartProgramForSetFolderFree(MyFolder, ProgramDataFolder & "PC-DMIS\")
+                            MyPCDMIS.OpenCloseTemporaryPartProgramForSetFolderFree(MyFolder, ProgramDataFolder & "PC-DMIS\")
                         Else
                             InfoPCDMISMussGestartetWerden()
                             End
@@ -372,12 +368,10 @@ Public Class frmHaupt
         Try
             Dim Prozesse As Process() = Process.GetProcesses()
             Dim MeinProzess As Process
-            Dim byueberprueft As Boolean = False
             For Each MeinProzess In Prozesse
                 With MeinProzess
                     If .MainWindowTitle = FensterID Then
                         MeinProzess.CloseMainWindow()
-                        byueberprueft = True
                         Exit For
                     End If
                 End With
@@ -391,7 +385,7 @@ Public Class frmHaupt
 
         Try
 
-            Abfrage = MsgBox("PC-DMIS has to be started!!!", MsgBoxStyle.SystemModal Or MsgBoxStyle.Information, "Start PC-DMIS")
+            MsgBox("PC-DMIS has to be started!!!", MsgBoxStyle.SystemModal Or MsgBoxStyle.Information, "Start PC-DMIS")
 
         Catch ex As Exception
             DebugdateiSchreibenUndSchliessen(ex.StackTrace)
@@ -630,7 +624,7 @@ Public Class frmHaupt
             End If
 
             PrintCommDebugFile("SafetyPosition.prg will be prepared")
-            Dim result2 = CreateClearPointPartProgram()
+            CreateClearPointPartProgram()
             PrintCommDebugFile("SafetyPosition.prg is ready")
             VerbindungZuPTSPMStart = TimerVerbindungZuPTSPMStart
             VerbindungZuPTSPMStart.Start()
@@ -765,7 +759,7 @@ Public Class frmHaupt
     End Function
     Private Sub InfoConnectityWithPortIsImpossible(Port As String)
         Try
-            Abfrage = MsgBox(Language_Strings_For_KommentareFuerMSGBOX.Item(0) & vbLf & "<" & Port & ">", MsgBoxStyle.SystemModal Or MsgBoxStyle.Critical, Language_Strings_For_KommentareFuerMSGBOX.Item(0))
+            MsgBox(Language_Strings_For_KommentareFuerMSGBOX.Item(0) & vbLf & "<" & Port & ">", MsgBoxStyle.SystemModal Or MsgBoxStyle.Critical, Language_Strings_For_KommentareFuerMSGBOX.Item(0))
 
         Catch ex As Exception
             DebugdateiSchreibenUndSchliessen(ex.StackTrace)
@@ -861,8 +855,6 @@ Public Class frmHaupt
 
             MyThreadStartPartProgram = Nothing
 
-            Dim Result As Boolean = False
-            Dim FehlerVorhanden As Boolean = False
 
             PCD.Parts = PCD.App.PartPrograms
 
@@ -874,22 +866,22 @@ Public Class frmHaupt
                 PCD.App.Visible = Visible
             End If
 
-            Dim SafetyPosition As Boolean = CMMGoToParkPosition(False)
+            CMMGoToParkPosition(False)
 
             Select Case APPSettings.PartProgramStartCounter < APPSettings.ShutDownCounter
                 Case True
 
-                    Dim Ok As Boolean = RunPartProgramm(PartProgram)
+                    RunPartProgramm(PartProgram)
 
                 Case False
 
-                    Dim ProcessClosed As Boolean = ShutDownPCDMISProces()
+                    ShutDownPCDMISProces()
 
-                    Dim ProcessStart As Boolean = StartPCDMISProces()
+                    StartPCDMISProces()
 
                     APPSettings.PartProgramStartCounter = 0
 
-                    Dim Ok As Boolean = RunPartProgramm(PartProgram)
+                    RunPartProgramm(PartProgram)
 
 
             End Select
@@ -1141,9 +1133,7 @@ Public Class frmHaupt
 
                 If bl_VariableFundInforgramm(i) Then Continue For
 
-                Dim MyVar As String = StrVariableNameInPcdmisNichtGefunden
-
-                Select Case MyVar
+                Select Case StrVariableNameInPcdmisNichtGefunden
 
                     Case String.Empty, Nothing
                         StrVariableNameInPcdmisNichtGefunden = lstVariable_.Item(i).VariableNameInPCDMIS
@@ -1257,7 +1247,7 @@ Public Class frmHaupt
 
                     tbxManCommand.Enabled = False
 
-                    Dim SafetyPosition As Boolean = CMMGoToParkPosition(True)
+                    CMMGoToParkPosition(True)
                     Threading.Thread.Sleep(APPSettings.KeepCMMFreeAfterRunAfter * 1000)
                     Send(APPSettings.SendStringOnEndOfPartProgram)
                     PrintCommDebugFile("Pallet ready <" & APPSettings.SendStringOnEndOfPartProgram & "> to server")
@@ -1316,7 +1306,7 @@ Public Class frmHaupt
 
                             Select Case PCD.Cmd.Type
                                 Case OBTYPE.GET_PROBE_DATA
-                                    Dim Execute As String = PCD.Cmd.PutText(DefaultValue, ENUM_FIELD_TYPES.FILE_NAME, 0)
+                                    PCD.Cmd.PutText(DefaultValue, ENUM_FIELD_TYPES.FILE_NAME, 0)
                                     Exit For
                             End Select
 
@@ -2095,7 +2085,7 @@ Public Class frmHaupt
 
             End Select
 
-            Dim Success As Boolean = AlleGeoeffnetenPDFDateienSchliessen(APPSettings.APPPath & Dokumentname)
+            AlleGeoeffnetenPDFDateienSchliessen(APPSettings.APPPath & Dokumentname)
 
             If File.Exists(APPSettings.APPPath & Dokumentname) Then System.Diagnostics.Process.Start(APPSettings.APPPath & Dokumentname)
 
@@ -2128,7 +2118,7 @@ Public Class frmHaupt
             PCD.Cmds = Nothing
 
             Dim PcdmisEngine As New PCDMIS
-            Dim Result As Boolean = PcdmisEngine.ClosePCDMISProces(APPSettings.FolderAlleUserEinstellungen, PCD.App)
+            PcdmisEngine.ClosePCDMISProces(APPSettings.FolderAlleUserEinstellungen, PCD.App)
             PCD.App = Nothing
 
         Catch ex As Exception
@@ -2194,7 +2184,7 @@ Public Class frmHaupt
 
         APPSettings.IsonHomePosition = False
 
-        Dim SafetyPosition As Boolean = CMMGoToParkPosition(True)
+        CMMGoToParkPosition(True)
 
     End Sub
 
@@ -2202,7 +2192,7 @@ Public Class frmHaupt
 
         APPSettings.IsonHomePosition = True
 
-        Dim SafetyPosition As Boolean = CMMGoToParkPosition(False)
+        CMMGoToParkPosition(False)
 
     End Sub
 

@@ -19,8 +19,7 @@ Public Class frmProgramMapping
 
     Private Sub frmProgramMapping_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
-            Dim Result As Boolean
-            Result = SetDataGridViewColorsFormats(dgvProgrammMapping, Color.White, Color.FromArgb(19, 46, 53), True)
+            SetDataGridViewColorsFormats(dgvProgrammMapping, Color.White, Color.FromArgb(19, 46, 53), True)
             'Sprach Settings setzen
             Me.Text = Language_Strings_For_ProgramMapping(0)
             dgvProgrammMapping.Columns(0).HeaderText = Language_Strings_For_ProgramMapping(1)
@@ -74,9 +73,8 @@ Public Class frmProgramMapping
 
     Private Sub dgvProgrammMapping_RowsAdded(sender As Object, e As DataGridViewRowsAddedEventArgs) Handles dgvProgrammMapping.RowsAdded
         Try
-            Dim Result As Boolean
             ' Adding or removing rows shifts positions, so all headers are renumbered.
-            Result = SetNumbersInRowHeaders()
+            SetNumbersInRowHeaders()
         Catch ex As Exception
             DebugdateiSchreibenUndSchliessen(ex.StackTrace)
         End Try
@@ -100,8 +98,7 @@ Public Class frmProgramMapping
 
     Private Sub dgvProgrammMapping_RowsRemoved(sender As Object, e As DataGridViewRowsRemovedEventArgs) Handles dgvProgrammMapping.RowsRemoved
         Try
-            Dim Result As Boolean
-            Result = SetNumbersInRowHeaders()
+            SetNumbersInRowHeaders()
         Catch ex As Exception
             DebugdateiSchreibenUndSchliessen(ex.StackTrace)
         End Try
@@ -125,7 +122,6 @@ Public Class frmProgramMapping
         Try
             Dim hti As DataGridView.HitTestInfo = Nothing
             Dim MyCell As DataGridViewCell = Nothing
-            Dim Itemtext As String = ""
             With dgvProgrammMapping
                 hti = .HitTest(e.Location.X, e.Location.Y)
                 If hti.Type = DataGridViewHitTestType.Cell Then
@@ -161,10 +157,9 @@ Public Class frmProgramMapping
 
     Private Sub ContextMenuProgramSelection_Click(sender As Object, e As EventArgs)
         Try
-            Dim s As String = sender.ToString
             ' A menu item's ToString gives its text, so the item is matched by its translated
             ' caption.
-            Select Case s
+            Select Case sender.ToString
                 Case Language_Strings_For_ProgramMapping(5)
                     'Data-File öffnen
                     Dim ofd As New OpenFileDialog
@@ -228,10 +223,9 @@ Public Class frmProgramMapping
         End Try
     End Sub
 
-    Private Abfrage
     Public Sub InfoProgramIDValueExists(Value As String, Row As Integer)
         Try
-            Abfrage = MsgBox(Language_Strings_For_KommentareFuerMSGBOX(10) & " " & Row & "!", MsgBoxStyle.Critical + MsgBoxStyle.SystemModal, "<" & Value & "> " & Language_Strings_For_KommentareFuerMSGBOX(11))
+            MsgBox(Language_Strings_For_KommentareFuerMSGBOX(10) & " " & Row & "!", MsgBoxStyle.Critical + MsgBoxStyle.SystemModal, "<" & Value & "> " & Language_Strings_For_KommentareFuerMSGBOX(11))
         Catch ex As Exception
             DebugdateiSchreibenUndSchliessen(ex.StackTrace)
         End Try

@@ -18,8 +18,7 @@ Public Class frmSettings
 
     Private Sub frmSettings_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
-            Dim Result As Boolean
-            Result = SetDataGridViewColorsFormats(dgvArguments, Color.White, Color.FromArgb(19, 46, 53), True)
+            SetDataGridViewColorsFormats(dgvArguments, Color.White, Color.FromArgb(19, 46, 53), True)
             'Sprach Settings setzen
             Me.Text = Language_Strings_For_Einstellungen(0)
             butOK.Text = Language_Strings_For_Einstellungen(1)

@@ -2,7 +2,6 @@ Imports System.IO
 Imports PCDMIS_To_Pallet_Manager.modGlobaleVariablen
 
 Module modFunktionen
-    Dim Abfrage
     ''' <summary>
     ''' Hides the main form, shows the error and, after it is dismissed, appends a header line of
     ''' the form "dd.MM.yyyy    HH:mm:ss          product          Version x" plus the message to
@@ -21,7 +20,7 @@ Module modFunktionen
 
     Public Sub InfoPCDMISKannNichtGestartetWerden()
         Try
-            Abfrage = MsgBox(Language_Strings_For_KommentareFuerMSGBOX(2) & vbLf & Language_Strings_For_KommentareFuerMSGBOX(3), vbInformation + vbSystemModal, Language_Strings_For_KommentareFuerMSGBOX(4))
+            MsgBox(Language_Strings_For_KommentareFuerMSGBOX(2) & vbLf & Language_Strings_For_KommentareFuerMSGBOX(3), vbInformation + vbSystemModal, Language_Strings_For_KommentareFuerMSGBOX(4))
 
         Catch ex As Exception
             DebugdateiSchreibenUndSchliessen(ex.StackTrace)
@@ -508,7 +507,7 @@ Module modFunktionen
     ''' </summary>
     Public Sub InfoDateiKannNichtGelesenWerden(FileFullName As String)
         Try
-            Abfrage = MsgBox(Language_Strings_For_KommentareFuerMSGBOX(15) & vbCr & "<" & FileFullName & ">", vbCritical + vbSystemModal, Language_Strings_For_KommentareFuerMSGBOX(16))
+            MsgBox(Language_Strings_For_KommentareFuerMSGBOX(15) & vbCr & "<" & FileFullName & ">", vbCritical + vbSystemModal, Language_Strings_For_KommentareFuerMSGBOX(16))
 
         Catch ex As Exception
             DebugdateiSchreibenUndSchliessen(ex.StackTrace)

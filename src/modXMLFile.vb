@@ -17,7 +17,6 @@ Module modXMLFile
     ''' Each read assigns a new list, so a list returned earlier is not changed by later reads.
     ''' </summary>
     Private DataList As List(Of Nest)
-    Private Abfrage
 
     Public Function ValuesFromXMLFile(XMLFileName As String) As List(Of Nest)
         Try
@@ -121,7 +120,7 @@ Module modXMLFile
     ''' </summary>
     Public Sub InfoDateoKoennenNichtGelesenWerdenDebugdateiSchreiben(Fehler As String)
         Try
-            Abfrage = MsgBox(Language_Strings_For_KommentareFuerMSGBOX.Item(8), MsgBoxStyle.Critical + MsgBoxStyle.SystemModal, Language_Strings_For_KommentareFuerMSGBOX.Item(9))
+            MsgBox(Language_Strings_For_KommentareFuerMSGBOX.Item(8), MsgBoxStyle.Critical + MsgBoxStyle.SystemModal, Language_Strings_For_KommentareFuerMSGBOX.Item(9))
             FileOpen(99, APPSettings.FolderAlleUserEinstellungen & "Debug.txt", OpenMode.Append)
             PrintLine(99, Format(Today(), "dd.MM.yyyy") & "    " & Format(TimeOfDay(), "HH:mm:ss") & "          " & My.Application.Info.ProductName & "          Version " & My.Application.Info.Version.ToString)
             PrintLine(99, Fehler)
@@ -185,7 +184,7 @@ Module modXMLFile
 
     Private Sub InfoXMLFileDoesntExist(XMLFile As String)
         Try
-            Abfrage = MsgBox(Language_Strings_For_KommentareFuerMSGBOX(1) & vbLf & "<" & XMLFile & ">", MsgBoxStyle.Critical + MsgBoxStyle.SystemModal, Language_Strings_For_KommentareFuerMSGBOX(1))
+            MsgBox(Language_Strings_For_KommentareFuerMSGBOX(1) & vbLf & "<" & XMLFile & ">", MsgBoxStyle.Critical + MsgBoxStyle.SystemModal, Language_Strings_For_KommentareFuerMSGBOX(1))
         Catch ex As Exception
             DebugdateiSchreibenUndSchliessen(ex.StackTrace)
         End Try
