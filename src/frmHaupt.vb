@@ -1672,7 +1672,7 @@ Public Class frmHaupt
         End Try
     End Sub
 
-    Private Sub tbxMeinKommentar_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles tbxManCommand.KeyDown
+    Private Sub tbxManCommand_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles tbxManCommand.KeyDown
 
         Try
             If tbxManCommand.Focused Then
@@ -2066,7 +2066,7 @@ Public Class frmHaupt
 
     End Sub
 
-    Private Sub MenuShomUserManualToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MenuShowUserManual.Click
+    Private Sub MenuShowUserManual_Click(sender As Object, e As EventArgs) Handles MenuShowUserManual.Click
 
 
         Try
@@ -2180,7 +2180,7 @@ Public Class frmHaupt
 
     End Function
 
-    Private Sub butPARK_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butPARK.Click
+    Private Sub butPARK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butPARK.Click
 
         APPSettings.IsonHomePosition = False
 
@@ -2188,7 +2188,7 @@ Public Class frmHaupt
 
     End Sub
 
-    Private Sub butENDPARK_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butENDPARK.Click
+    Private Sub butENDPARK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butENDPARK.Click
 
         APPSettings.IsonHomePosition = True
 

@@ -3,7 +3,7 @@ Option Strict On
 
 Public Class frmInfo
 
-    Private Sub frm_Info_FormClosed(sender As System.Object, e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub frmInfo_FormClosed(sender As System.Object, e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Try
             With frmHaupt
                 ' Copies this window's position back so the main window reappears where the info
@@ -20,7 +20,7 @@ Public Class frmInfo
     End Sub
 
 
-    Private Sub frm_Info_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
+    Private Sub frmInfo_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
         Try
             'Productname 
             Dim Productname As String
