@@ -1,45 +1,45 @@
 Public Class clsStringKodierung
    Public Shared Function Decrypt(ByVal source As String, ByVal theKey As Integer) As String
 
-      Dim arraydecrypt As New Random(theKey)
-      Dim arraykey As Byte()
-      Dim data As Byte()
-      arraykey = Convert.FromBase64String(source)
+      Dim KeyGenerator As New Random(theKey)
+      Dim TextBytes As Byte()
+      Dim KeyBytes As Byte()
+      TextBytes = Convert.FromBase64String(source)
       'Zufallszahlen erzeugen
-      ReDim data((arraykey.Length - 1))
-      arraydecrypt.NextBytes(data)
+      ReDim KeyBytes((TextBytes.Length - 1))
+      KeyGenerator.NextBytes(KeyBytes)
 
-      For x As Integer = 0 To (arraykey.Length - 1)
+      For x As Integer = 0 To (TextBytes.Length - 1)
 
-         arraykey(x) = arraykey(x) Xor data(x)
+         TextBytes(x) = TextBytes(x) Xor KeyBytes(x)
 
       Next
 
-      Return System.Text.Encoding.UTF8.GetString(arraykey)
+      Return System.Text.Encoding.UTF8.GetString(TextBytes)
 
    End Function
 
    Public Shared Function Encrypt(ByVal source As String, ByVal theKey As Integer) As String
 
-      Dim arraycrypt As New Random(theKey)
+      Dim KeyGenerator As New Random(theKey)
 
-      Dim data As Byte()
-
-
-      ReDim data((System.Text.Encoding.UTF8.GetByteCount(source) - 1))
-
-      Dim arraykey As Byte() = System.Text.Encoding.UTF8.GetBytes(source)
+      Dim KeyBytes As Byte()
 
 
-      arraycrypt.NextBytes(data)
+      ReDim KeyBytes((System.Text.Encoding.UTF8.GetByteCount(source) - 1))
 
-      For x As Integer = 0 To (arraykey.Length - 1)
+      Dim TextBytes As Byte() = System.Text.Encoding.UTF8.GetBytes(source)
 
-         arraykey(x) = arraykey(x) Xor data(x)
+
+      KeyGenerator.NextBytes(KeyBytes)
+
+      For x As Integer = 0 To (TextBytes.Length - 1)
+
+         TextBytes(x) = TextBytes(x) Xor KeyBytes(x)
 
 
       Next
-      Return Convert.ToBase64String(arraykey)
+      Return Convert.ToBase64String(TextBytes)
 
    End Function
 

@@ -27,7 +27,7 @@ Public Class frmHaupt
     Private streamw As StreamWriter
     Private streamr As StreamReader
     Private client As New TcpClient
-    Private t As New System.Threading.Thread(AddressOf Listen)
+    Private ListenThread As New System.Threading.Thread(AddressOf Listen)
     Public TCPIPStatusObject As ToolStripStatusLabel
 
     Dim MyThreadStartPartProgram As New System.Threading.Thread(AddressOf StartPartProgram)
@@ -37,7 +37,7 @@ Public Class frmHaupt
     Dim CustomCommandArg2 As Array
     Dim CustomCommandArg3 As Array
     Dim CustomCommandArg4 As Array
-    Private ProgrammVerzeichnis As String
+    Private ProgrammDatei As String
 
     Private Sub frmHaupt_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
@@ -405,7 +405,7 @@ Public Class frmHaupt
 
             Dim DefaultValue = "PRESET"
             Dim DefaultProbeFile As String = ""
-            DefaultProbeFile = MyPCDMIS.GetPcdmisSetting(APPSettings.FolderAlleUserEinstellungen, "LOCAL_MACHINE", "USER_Option", "LastProbeFile", DefaultValue)
+            DefaultProbeFile = MyPCDSettings.GetPcdmisSetting(APPSettings.FolderAlleUserEinstellungen, "LOCAL_MACHINE", "USER_Option", "LastProbeFile", DefaultValue)
 
             If System.IO.File.Exists(APPSettings.APPPath + "SafetyPosition.prg") Then
 
@@ -722,7 +722,7 @@ Public Class frmHaupt
         Try
             Try
                 client = New TcpClient
-                t = New System.Threading.Thread(AddressOf Listen)
+                ListenThread = New System.Threading.Thread(AddressOf Listen)
 
                 client.Connect(TCPIP, CInt(Port))
 
@@ -731,7 +731,7 @@ Public Class frmHaupt
                     stream = client.GetStream()
                     streamw = New StreamWriter(stream)
                     streamr = New StreamReader(stream)
-                    t.Start()
+                    ListenThread.Start()
                     MenuAmpel.BackgroundImage = My.Resources.Resources.YES_SET
                     tbxManCommand.Enabled = True
                     Send("ONLINE")
@@ -1111,10 +1111,10 @@ Public Class frmHaupt
 
                             Try
                                 PrintCommDebugFile("Was sent to PC-DMIS part program   " & WertLinkeSeite & "=" & APPSettings.ProgramData(APPSettings.NestNummer - 1).Areas.Item(lstVariable_.Item(i1).INDEX).Value)
-                                DoIt(WertLinkeSeite, APPSettings.ProgramData(APPSettings.NestNummer - 1).Areas.Item(lstVariable_.Item(i1).INDEX).Value)
+                                VariableErsetzen(WertLinkeSeite, APPSettings.ProgramData(APPSettings.NestNummer - 1).Areas.Item(lstVariable_.Item(i1).INDEX).Value)
                             Catch ex As Exception
                                 PrintCommDebugFile("Was sent to PC-DMIS part program   " & WertLinkeSeite & "=value doesn't exist")
-                                DoIt(WertLinkeSeite, Nothing)
+                                VariableErsetzen(WertLinkeSeite, Nothing)
                             End Try
 
                             bl_VariableFundInforgramm(i1) = True
@@ -1296,7 +1296,7 @@ Public Class frmHaupt
                     If Not Ok Then
                         Dim DefaultValue = "PRESET"
                         Dim DefaultProbeFile As String = ""
-                        DefaultProbeFile = MyPCDMIS.GetPcdmisSetting(APPSettings.FolderAlleUserEinstellungen, "LOCAL_MACHINE", "USER_Option", "LastProbeFile", DefaultValue)
+                        DefaultProbeFile = MyPCDSettings.GetPcdmisSetting(APPSettings.FolderAlleUserEinstellungen, "LOCAL_MACHINE", "USER_Option", "LastProbeFile", DefaultValue)
 
                         PCD.Cmds = PCD.Part.Commands
 
@@ -1404,7 +1404,7 @@ Public Class frmHaupt
 
     End Function
 
-    Private Function MarkCommands(PartEndparkRunType As String) As Boolean
+    Private Function MarkCommands(ParkEndparkRunType As String) As Boolean
         Try
 
             PCD.Cmds = PCD.Part.Commands
@@ -1421,13 +1421,13 @@ Public Class frmHaupt
 
                         Dim DefaultValue = "PRESET"
                         Dim DefaultProbeFile As String = ""
-                        DefaultProbeFile = MyPCDMIS.GetPcdmisSetting(APPSettings.FolderAlleUserEinstellungen, "LOCAL_MACHINE", "USER_Option", "LastProbeFile", DefaultValue)
+                        DefaultProbeFile = MyPCDSettings.GetPcdmisSetting(APPSettings.FolderAlleUserEinstellungen, "LOCAL_MACHINE", "USER_Option", "LastProbeFile", DefaultValue)
                         PCD.Cmd.PutText(DefaultValue, ENUM_FIELD_TYPES.FILE_NAME, 0)
                         PCD.Cmd.Marked = True
 
                     Case OBTYPE.MOVE_CLEARPOINT
 
-                        Select Case PartEndparkRunType
+                        Select Case ParkEndparkRunType
 
                             Case "SAFETYPOINT"
 
@@ -1450,7 +1450,7 @@ Public Class frmHaupt
 
                     Case 32000
 
-                        Select Case PartEndparkRunType
+                        Select Case ParkEndparkRunType
 
                             Case "PARK"
 
@@ -1869,19 +1869,19 @@ Public Class frmHaupt
             If Not IsNothing(PCD.App.ActivePartProgram) Then
                 If Not IsNothing(PCD.Part) Then
 
-                    Dim ProgrammPfadUndName = System.IO.Path.GetDirectoryName(PCD.App.ActivePartProgram.FullName)
+                    Dim ProgrammOrdner = System.IO.Path.GetDirectoryName(PCD.App.ActivePartProgram.FullName)
 
-                    If Microsoft.VisualBasic.Right(ProgrammPfadUndName, 1) <> "\" Then
-                        ProgrammPfadUndName = ProgrammPfadUndName + "\"
+                    If Microsoft.VisualBasic.Right(ProgrammOrdner, 1) <> "\" Then
+                        ProgrammOrdner = ProgrammOrdner + "\"
                     End If
 
-                    Dim DirAcessRights3 As New UserAccessRights(ProgrammPfadUndName)
+                    Dim DirAcessRights3 As New UserAccessRights(ProgrammOrdner)
 
-                    Dim Success = DirAcessRights3.DirectoryPermissionsExist(APPSettings.FolderAlleUserEinstellungen, ProgrammPfadUndName, "FileWrite")
+                    Dim Success = DirAcessRights3.DirectoryPermissionsExist(APPSettings.FolderAlleUserEinstellungen, ProgrammOrdner, "FileWrite")
 
                     If Success Then
                         PCD.Part.Save()
-                        ProgrammVerzeichnis = PCD.Part.Path & PCD.Part.Name
+                        ProgrammDatei = PCD.Part.Path & PCD.Part.Name
 
                         Dim Teil_1 As String = ""
                         Dim Teil_2 As String = ""
@@ -2052,7 +2052,7 @@ Public Class frmHaupt
 
                         If HasSuccess Then
                             Orner = Orner & "\" & sDatum & "__" & sZeit & "____CopyOf_" & PCD.Part.Name
-                            FileCopy(ProgrammVerzeichnis, Orner)
+                            FileCopy(ProgrammDatei, Orner)
                         End If
 
                     End If

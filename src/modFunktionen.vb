@@ -32,7 +32,7 @@ Module modFunktionen
     ''' and an empty string write an empty quoted value "". Any other text is written wrapped in
     ''' double quotes.
     ''' </summary>
-    Public Sub DoIt(GesuchteVariable As String, Optional ErsetzeDurch As String = Nothing)
+    Public Sub VariableErsetzen(GesuchteVariable As String, Optional ErsetzeDurch As String = Nothing)
         'Ersetzt eine Variable durch eine andere, falls ErsetzeDurch ist auf Nothing dann wir der Value ganz gelöscht, sonst die GesuechteVariable durch den Variablen Wert von 
         'Ersetzedurch ersetzt, es werden immer Hochkommata gesetzt, (weil es auch in der XML nicht anders geht !!!!)
         Try
@@ -208,7 +208,7 @@ Module modFunktionen
         End Try
     End Sub
 
-    Public Function AlleGeoeffnetenPDFDateienSchliessen(ByRef ProgramDataAppFolder As String) As Boolean
+    Public Function AlleGeoeffnetenPDFDateienSchliessen(ByRef PDFDatei As String) As Boolean
         ' Alle geöffneten PDF Dateien schließen
         Try
             Dim processlist As Process() = Process.GetProcesses()
@@ -408,19 +408,19 @@ Module modFunktionen
             Dim Cnt As Integer
             Cnt = 0
             If System.IO.File.Exists(sFile) = True Then
-                Dim BooleanValue As Boolean
-                BooleanValue = True
-                Do While BooleanValue = True
+                Dim DateiBelegt As Boolean
+                DateiBelegt = True
+                Do While DateiBelegt = True
                     Try
-                        Dim HandleErr As Short
+                        Dim fnr As Integer
                         ' FreeFile avoids clashing with file numbers held elsewhere, such as 99 in
                         ' the debug writer.
-                        HandleErr = FreeFile()
-                        FileOpen(HandleErr, sFile, OpenMode.Binary, OpenAccess.ReadWrite, OpenShare.LockReadWrite)
-                        FileClose(HandleErr)
-                        BooleanValue = False
+                        fnr = FreeFile()
+                        FileOpen(fnr, sFile, OpenMode.Binary, OpenAccess.ReadWrite, OpenShare.LockReadWrite)
+                        FileClose(fnr)
+                        DateiBelegt = False
                     Catch ex As Exception
-                        BooleanValue = True
+                        DateiBelegt = True
                         Threading.Thread.Sleep(1000)
                         Cnt += 1
                         ' Ten failed attempts with 1000 ms pauses give roughly 10 seconds before

@@ -124,6 +124,6 @@ Module modGlobaleVariablen
     ''' This is the only member here created at startup. It is built the first time the module
     ''' is used.
     ''' </summary>
-    Public MyPCDMIS As New Engine_PCDLRN.PCDSettings
+    Public MyPCDSettings As New Engine_PCDLRN.PCDSettings
 
 End Module

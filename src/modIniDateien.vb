@@ -90,13 +90,13 @@ Module modIniDateien
                 Dim PermissionExist As Boolean = MyUserAccessRights.DirectoryPermissionsExist(.FolderAlleUserEinstellungen, .FolderAlleUserEinstellungen, "FileRead")
                 If PermissionExist = True Then
 
-                    Dim Freigeben As Integer
+                    Dim fnr As Integer
                     If System.IO.File.Exists(APPSettings.FolderAlleUserEinstellungen & "Loops.dat") = True Then
-                        Freigeben = FreeFile()
-                        FileOpen(Freigeben, APPSettings.FolderAlleUserEinstellungen & "Loops.dat", OpenMode.Input)
+                        fnr = FreeFile()
+                        FileOpen(fnr, APPSettings.FolderAlleUserEinstellungen & "Loops.dat", OpenMode.Input)
                         ' An empty Loops.dat has no line to read and counts as text that is not
                         ' numeric.
-                        Dim Loops As String = If(EOF(Freigeben), "", LineInput(Freigeben))
+                        Dim Loops As String = If(EOF(fnr), "", LineInput(fnr))
                         If IsNumeric(Trim(Loops)) = True Then
                             ' CLng rounds half to even before the integer division, so "12.5"
                             ' gives 12 and "37" gives 37. Text that is not numeric falls back to
@@ -105,7 +105,7 @@ Module modIniDateien
                         Else
                             .ShutDownCounter = 100
                         End If
-                        FileClose(Freigeben)
+                        FileClose(fnr)
                         If System.IO.Directory.Exists(APPSettings.FolderAlleUserEinstellungen) = True Then
                             If MyUserAccessRights.DirectoryPermissionsExist(APPSettings.FolderAlleUserEinstellungen, APPSettings.FolderAlleUserEinstellungen & "Loops.dat", "FileDelete") = True Then
                                 System.IO.File.Delete(APPSettings.FolderAlleUserEinstellungen & "Loops.dat")

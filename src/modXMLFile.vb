@@ -20,15 +20,15 @@ Module modXMLFile
 
     Public Function ValuesFromXMLFile(XMLFileName As String) As List(Of Nest)
         Try
-            Dim InfoCarriage As Boolean = False
-            Dim FirstNest As New Nest
-            Dim FirstAreaOfNest As New Area
+            Dim InNest As Boolean = False
+            Dim CurrentNest As New Nest
+            Dim CurrentArea As New Area
 
             System.Threading.Thread.Sleep(500) ' Wartezeit da eben noch geschrieben wird und XMLDatei (noch nicht fertig geschrieben = SchreibSperre)
             If IO.File.Exists(XMLFileName) = True Then
                 DataList = New List(Of Nest)
-                FirstNest = New Nest
-                FirstAreaOfNest = New Area
+                CurrentNest = New Nest
+                CurrentArea = New Area
 
                 Using Reader As New Xml.XmlTextReader(XMLFileName)
                 With Reader
@@ -41,31 +41,31 @@ Module modXMLFile
                                 ' Once a nest has started, any element whose name does not contain
                                 ' NestKnotenName opens a new area. Any named area still pending is
                                 ' stored first. Elements before the first nest are skipped.
-                                If (Split(.Name, APPSettings.NestKnotenName).Length <= 1) And InfoCarriage = True Then
-                                    If (IsNothing(FirstAreaOfNest.Name)) = False Then
-                                        FirstNest.Areas.Add(FirstAreaOfNest)
+                                If (Split(.Name, APPSettings.NestKnotenName).Length <= 1) And InNest = True Then
+                                    If (IsNothing(CurrentArea.Name)) = False Then
+                                        CurrentNest.Areas.Add(CurrentArea)
                                     End If
                                     ' Assigning Nothing to a structure resets Name and Value to
                                     ' Nothing. The pending checks rely on that.
-                                    FirstAreaOfNest = Nothing
-                                    FirstAreaOfNest.Name = .Name
+                                    CurrentArea = Nothing
+                                    CurrentArea.Name = .Name
                                 End If
 
-                                ' The pending area must be added before FirstNest is replaced, or
+                                ' The pending area must be added before CurrentNest is replaced, or
                                 ' it would go into the new nest.
                                 If Split(.Name, APPSettings.NestKnotenName).Length > 1 Then                               ' NestEinträge
-                                    If (IsNothing(FirstAreaOfNest.Name)) = False Then
-                                        FirstNest.Areas.Add(FirstAreaOfNest)
-                                        FirstAreaOfNest = Nothing
+                                    If (IsNothing(CurrentArea.Name)) = False Then
+                                        CurrentNest.Areas.Add(CurrentArea)
+                                        CurrentArea = Nothing
                                     End If
 
-                                    If (IsNothing(FirstNest.Name)) = False Then
-                                        DataList.Add(FirstNest)
+                                    If (IsNothing(CurrentNest.Name)) = False Then
+                                        DataList.Add(CurrentNest)
                                     End If
-                                    FirstNest = Nothing
-                                    FirstNest.Name = .Name
-                                    FirstNest.Areas = New List(Of Area)
-                                    InfoCarriage = True
+                                    CurrentNest = Nothing
+                                    CurrentNest.Name = .Name
+                                    CurrentNest.Areas = New List(Of Area)
+                                    InNest = True
                                 End If
 
 
@@ -73,16 +73,16 @@ Module modXMLFile
                                 ' value is kept.
                                 If .AttributeCount > 0 Then
                                     While .MoveToNextAttribute
-                                        FirstAreaOfNest.Value = .Value
+                                        CurrentArea.Value = .Value
                                     End While
                                 End If
                             ' Text completes the current area. Resetting it afterwards stops the
                             ' next element from adding it a second time.
                             Case Xml.XmlNodeType.Text
-                                If InfoCarriage = True Then
-                                    FirstAreaOfNest.Value = .Value
-                                    FirstNest.Areas.Add(FirstAreaOfNest)
-                                    FirstAreaOfNest = Nothing
+                                If InNest = True Then
+                                    CurrentArea.Value = .Value
+                                    CurrentNest.Areas.Add(CurrentArea)
+                                    CurrentArea = Nothing
                                 End If
                             Case Xml.XmlNodeType.Comment
 
@@ -91,9 +91,9 @@ Module modXMLFile
 
                     ' The last nest has no following nest element to store it, nor its last area,
                     ' so both are added here.
-                    If (IsNothing(FirstNest.Name)) = False Then
-                        If (IsNothing(FirstAreaOfNest.Name)) = False Then FirstNest.Areas.Add(FirstAreaOfNest)
-                        DataList.Add(FirstNest)
+                    If (IsNothing(CurrentNest.Name)) = False Then
+                        If (IsNothing(CurrentArea.Name)) = False Then CurrentNest.Areas.Add(CurrentArea)
+                        DataList.Add(CurrentNest)
                     End If
 
                     .Close()
@@ -141,38 +141,38 @@ Module modXMLFile
         Try
             System.Threading.Thread.Sleep(100) ' Wartezeit da eben noch geschrieben wird und XMLDatei (noch nicht fertig geschrieben = SchreibSperre)
             DataList = New List(Of Nest)
-            Dim FirstNest As New Nest
-            Dim FirstAreaOfNest As New Area
+            Dim CurrentNest As New Nest
+            Dim CurrentArea As New Area
 
             For i As Integer = 0 To Split(DataString, APPSettings.Separator).Length - 1
                 If Split(Split(DataString, APPSettings.Separator)(i), APPSettings.NestKnotenName).Length > 1 Then
-                    If (IsNothing(FirstAreaOfNest.Value)) = False Then
-                        FirstNest.Areas.Add(FirstAreaOfNest)
-                        FirstAreaOfNest = Nothing
+                    If (IsNothing(CurrentArea.Value)) = False Then
+                        CurrentNest.Areas.Add(CurrentArea)
+                        CurrentArea = Nothing
                     End If
 
-                    If (IsNothing(FirstNest.Name)) = False Then
-                        DataList.Add(FirstNest)
+                    If (IsNothing(CurrentNest.Name)) = False Then
+                        DataList.Add(CurrentNest)
                     End If
 
-                    FirstNest = New Nest
-                    FirstNest.Name = Split(DataString, APPSettings.Separator)(i)
-                    FirstNest.Areas = New List(Of Area)
+                    CurrentNest = New Nest
+                    CurrentNest.Name = Split(DataString, APPSettings.Separator)(i)
+                    CurrentNest.Areas = New List(Of Area)
                 End If
 
                 If Split(Split(DataString, APPSettings.Separator)(i), APPSettings.NestKnotenName).Length <= 1 Then
-                    If (IsNothing(FirstAreaOfNest.Value)) = False Then
-                        FirstNest.Areas.Add(FirstAreaOfNest)
+                    If (IsNothing(CurrentArea.Value)) = False Then
+                        CurrentNest.Areas.Add(CurrentArea)
                     End If
-                    FirstAreaOfNest = Nothing
-                    FirstAreaOfNest.Value = Split(DataString, APPSettings.Separator)(i)
-                    FirstNest.Areas.Add(FirstAreaOfNest)
-                    FirstAreaOfNest = Nothing
+                    CurrentArea = Nothing
+                    CurrentArea.Value = Split(DataString, APPSettings.Separator)(i)
+                    CurrentNest.Areas.Add(CurrentArea)
+                    CurrentArea = Nothing
                 End If
             Next
 
-            If (IsNothing(FirstNest.Name)) = False Then
-                DataList.Add(FirstNest)
+            If (IsNothing(CurrentNest.Name)) = False Then
+                DataList.Add(CurrentNest)
             End If
 
             Return DataList
@@ -202,9 +202,9 @@ Module modXMLFile
             ' DocumentElement is still Nothing here, so the declaration goes in as the first node.
             NewDocument.InsertBefore(NewDocument.CreateXmlDeclaration("1.0", "utf-8", Nothing), NewDocument.DocumentElement)            ' Create Document
             NewDocument.AppendChild(NewDocument.CreateElement("ApplicationSettings"))
-            Dim BackupElement As Xml.XmlElement = NewDocument.SelectSingleNode("ApplicationSettings").AppendChild(NewDocument.CreateElement("Mapping"))        ' Create Part
+            Dim MappingElement As Xml.XmlElement = NewDocument.SelectSingleNode("ApplicationSettings").AppendChild(NewDocument.CreateElement("Mapping"))        ' Create Part
 
-            With BackupElement
+            With MappingElement
                 If APPSettings.Mapping.Count > 0 Then
                     For i As Integer = 0 To (APPSettings.Mapping.Count - 1)
                         .AppendChild(NewDocument.CreateElement("Resource")).InnerText = APPSettings.Mapping.Item(i).Resource

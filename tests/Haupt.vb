@@ -171,7 +171,7 @@ Friend NotInheritable Class Haupt
     ''' <summary>Closes the connection as the program's exit does and waits for its listener to end.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
         Run(Sub() Form.StopConnectingAsClient())
-        Dim Listening = CType(GetType(frmHaupt).GetField("t", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Form), Thread)
+        Dim Listening = CType(GetType(frmHaupt).GetField("ListenThread", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Form), Thread)
         If Listening.IsAlive Then Listening.Join(10000)
         Run(Sub() Form.Dispose())
     End Sub
