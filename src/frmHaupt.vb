@@ -137,11 +137,11 @@ Public Class frmHaupt
             End If
 
 
-            Dim MyDirAcessRights2 = New UserAccessRights("")
+            Dim MyRegistryAccessRights = New UserAccessRights("")
 
-            Dim Ok2 = MyDirAcessRights2.WritePermissionsForRegistryExist(APPSettings.FolderAlleUserEinstellungen, "HKEY_CLASSES_ROOT\PCDLRN.Application\")
+            Dim RegistryPermissionsExist = MyRegistryAccessRights.WritePermissionsForRegistryExist(APPSettings.FolderAlleUserEinstellungen, "HKEY_CLASSES_ROOT\PCDLRN.Application\")
 
-            If Ok2 = False Then
+            If RegistryPermissionsExist = False Then
                 End
             End If
 
@@ -203,9 +203,9 @@ Public Class frmHaupt
             Dim fnr As Integer = FreeFile()
             If System.IO.File.Exists(APPSettings.FolderAlleUserEinstellungen & "MyMappingList.txt") Then
                 Dim MyDateisystem As New Files
-                Dim blOK As Boolean = MyDateisystem.IsXMLFile(APPSettings.FolderAlleUserEinstellungen, APPSettings.FolderAlleUserEinstellungen & "MyMappingList.txt")
+                Dim MappingIstXML As Boolean = MyDateisystem.IsXMLFile(APPSettings.FolderAlleUserEinstellungen, APPSettings.FolderAlleUserEinstellungen & "MyMappingList.txt")
 
-                If blOK = False Then
+                If MappingIstXML = False Then
                     Try
                         FileOpen(fnr, APPSettings.FolderAlleUserEinstellungen & "MyMappingList.txt", OpenMode.Input)
 
@@ -222,7 +222,7 @@ Public Class frmHaupt
                         End
                     End Try
                 Else
-                    Select Case blOK
+                    Select Case MappingIstXML
                         Case True
                             Dim Datei As XmlDocument = New XmlDocument
                             Datei.Load(APPSettings.FolderAlleUserEinstellungen + "MyMappingList.txt")
@@ -302,9 +302,9 @@ Public Class frmHaupt
                         End If
 
 
-                        Dim TempFolder1 = Split(MyFolder, "\")(Split(MyFolder, "\").Length - 2)
+                        Dim OrdnerName = Split(MyFolder, "\")(Split(MyFolder, "\").Length - 2)
 
-                        NachFensterSuchenUndSchliessen(TempFolder1)
+                        NachFensterSuchenUndSchliessen(OrdnerName)
 
                         If ProzesGestartet("PCDLRN") Then
                             Dim MyPCDMIS As New PCDMIS
@@ -527,22 +527,22 @@ Public Class frmHaupt
             ' Wenn es die Datei gibt, dann auslesen
             If File.Exists(AllUserSettingsFolder.FolderAlleUserEinstellungen & "InterfaceInfo.txt") Then
 
-                Dim strDummy As String = String.Empty
+                Dim InterfaceZeile As String = String.Empty
                 Dim fschnr As Integer = FreeFile()
 
                 FileOpen(fschnr, AllUserSettingsFolder.FolderAlleUserEinstellungen & "InterfaceInfo.txt", OpenMode.Input)
 
                 Try
 
-                    strDummy = LineInput(fschnr)
+                    InterfaceZeile = LineInput(fschnr)
 
                 Catch ex As Exception
-                    strDummy = String.Empty
+                    InterfaceZeile = String.Empty
                 End Try
 
                 FileClose(fschnr)
 
-                runtimeDriverVersion = strDummy
+                runtimeDriverVersion = InterfaceZeile
 
             Else
 
@@ -1073,7 +1073,7 @@ Public Class frmHaupt
 
             Dim lstVariable_ As New List(Of Variable_)
 
-            Dim Variable_ As Variable_ = Nothing
+            Dim MyVariable As Variable_ = Nothing
 
             For i As Integer = 0 To APPSettings.Arguments.Count - 1
 
@@ -1081,16 +1081,16 @@ Public Class frmHaupt
 
                     If Not .Arguments.Item(i).VariablePCDMIS = "" Then
 
-                        Variable_.INDEX = i
-                        Variable_.VariableNameInPCDMIS = .Arguments.Item(i).VariablePCDMIS
-                        lstVariable_.Add(Variable_)
+                        MyVariable.INDEX = i
+                        MyVariable.VariableNameInPCDMIS = .Arguments.Item(i).VariablePCDMIS
+                        lstVariable_.Add(MyVariable)
                     End If
 
                 End With
 
             Next
 
-            Dim bl_VariableFundInforgramm(lstVariable_.Count - 1) As Boolean
+            Dim VariableGefunden(lstVariable_.Count - 1) As Boolean
 
             If IsNothing(PCD.Part) Then PCD.Part = PCD.App.ActivePartProgram
             PCD.Cmds = PCD.Part.Commands
@@ -1099,7 +1099,7 @@ Public Class frmHaupt
 
                 PCD.Cmd = PCD.Cmds.Item(i)
 
-                If AlleVariablenImProgrammGefunden(bl_VariableFundInforgramm) = True Then Exit For
+                If AlleVariablenImProgrammGefunden(VariableGefunden) = True Then Exit For
 
                 If PCD.Cmd.IsFlowControl Then
 
@@ -1117,7 +1117,7 @@ Public Class frmHaupt
                                 VariableErsetzen(WertLinkeSeite, Nothing)
                             End Try
 
-                            bl_VariableFundInforgramm(i1) = True
+                            VariableGefunden(i1) = True
 
                         End If
 
@@ -1129,9 +1129,9 @@ Public Class frmHaupt
 
             Dim StrVariableNameInPcdmisNichtGefunden As String = Nothing
 
-            For i As Integer = 0 To bl_VariableFundInforgramm.Length - 1
+            For i As Integer = 0 To VariableGefunden.Length - 1
 
-                If bl_VariableFundInforgramm(i) Then Continue For
+                If VariableGefunden(i) Then Continue For
 
                 Select Case StrVariableNameInPcdmisNichtGefunden
 
@@ -1875,9 +1875,9 @@ Public Class frmHaupt
                         ProgrammOrdner = ProgrammOrdner + "\"
                     End If
 
-                    Dim DirAcessRights3 As New UserAccessRights(ProgrammOrdner)
+                    Dim DirAcessRights As New UserAccessRights(ProgrammOrdner)
 
-                    Dim Success = DirAcessRights3.DirectoryPermissionsExist(APPSettings.FolderAlleUserEinstellungen, ProgrammOrdner, "FileWrite")
+                    Dim Success = DirAcessRights.DirectoryPermissionsExist(APPSettings.FolderAlleUserEinstellungen, ProgrammOrdner, "FileWrite")
 
                     If Success Then
                         PCD.Part.Save()
@@ -1984,8 +1984,8 @@ Public Class frmHaupt
 
                             If Not System.IO.Directory.Exists(Orner) Then
 
-                                DirAcessRights3 = New UserAccessRights(Orner)
-                                If DirAcessRights3.DirectoryPermissionsExist(APPSettings.FolderAlleUserEinstellungen, Orner, "MkDir") Then
+                                DirAcessRights = New UserAccessRights(Orner)
+                                If DirAcessRights.DirectoryPermissionsExist(APPSettings.FolderAlleUserEinstellungen, Orner, "MkDir") Then
                                     MkDir(Orner)
                                 Else
                                     Exit Sub
@@ -2002,8 +2002,8 @@ Public Class frmHaupt
 
                             If Not System.IO.Directory.Exists(Orner) Then
 
-                                DirAcessRights3 = New UserAccessRights(Orner)
-                                If DirAcessRights3.DirectoryPermissionsExist(APPSettings.FolderAlleUserEinstellungen, Orner, "MkDir") Then
+                                DirAcessRights = New UserAccessRights(Orner)
+                                If DirAcessRights.DirectoryPermissionsExist(APPSettings.FolderAlleUserEinstellungen, Orner, "MkDir") Then
                                     MkDir(Orner)
                                 Else
                                     Exit Sub
@@ -2019,8 +2019,8 @@ Public Class frmHaupt
 
                             If Not System.IO.Directory.Exists(Orner) Then
 
-                                DirAcessRights3 = New UserAccessRights(Orner)
-                                If DirAcessRights3.DirectoryPermissionsExist(APPSettings.FolderAlleUserEinstellungen, Orner, "MkDir") Then
+                                DirAcessRights = New UserAccessRights(Orner)
+                                If DirAcessRights.DirectoryPermissionsExist(APPSettings.FolderAlleUserEinstellungen, Orner, "MkDir") Then
                                     MkDir(Orner)
                                 Else
                                     Exit Sub
@@ -2036,8 +2036,8 @@ Public Class frmHaupt
 
                             If Not System.IO.Directory.Exists(Orner) Then
 
-                                DirAcessRights3 = New UserAccessRights(Orner)
-                                If DirAcessRights3.DirectoryPermissionsExist(APPSettings.FolderAlleUserEinstellungen, Orner, "MkDir") Then
+                                DirAcessRights = New UserAccessRights(Orner)
+                                If DirAcessRights.DirectoryPermissionsExist(APPSettings.FolderAlleUserEinstellungen, Orner, "MkDir") Then
                                     MkDir(Orner)
                                 Else
                                     Exit Sub
@@ -2047,8 +2047,8 @@ Public Class frmHaupt
 
                         End If
 
-                        Dim DirAcessRights2 As New UserAccessRights(Orner)
-                        Dim HasSuccess = DirAcessRights2.DirectoryPermissionsExist(APPSettings.FolderAlleUserEinstellungen, Orner, "FileCopy")
+                        Dim TargetAcessRights As New UserAccessRights(Orner)
+                        Dim HasSuccess = TargetAcessRights.DirectoryPermissionsExist(APPSettings.FolderAlleUserEinstellungen, Orner, "FileCopy")
 
                         If HasSuccess Then
                             Orner = Orner & "\" & sDatum & "__" & sZeit & "____CopyOf_" & PCD.Part.Name

@@ -121,13 +121,13 @@ Public Class frmProgramMapping
     Private Sub dgvProgrammMapping_MouseDown(sender As Object, e As MouseEventArgs) Handles dgvProgrammMapping.MouseDown
         Try
             Dim hti As DataGridView.HitTestInfo = Nothing
-            Dim MyCell As DataGridViewCell = Nothing
+            Dim Cell As DataGridViewCell = Nothing
             With dgvProgrammMapping
                 hti = .HitTest(e.Location.X, e.Location.Y)
                 If hti.Type = DataGridViewHitTestType.Cell Then
-                    MyCell = .Rows(hti.RowIndex).Cells(hti.ColumnIndex)
+                    Cell = .Rows(hti.RowIndex).Cells(hti.ColumnIndex)
                     .ClearSelection()
-                    MyCell.Selected = True
+                    Cell.Selected = True
                     'Diese Fensterposition aufrufen
                     Select Case e.Button
                         Case MouseButtons.Left
@@ -136,11 +136,11 @@ Public Class frmProgramMapping
                                 ' The menu is rebuilt on every right-click, so only one item and
                                 ' one handler exist at a time.
                                 taskmenu.Items.Clear()
-                                Dim TK As ToolStripMenuItem
-                                TK = New ToolStripMenuItem(Language_Strings_For_ProgramMapping(5))
-                                taskmenu.Items.Add(TK)
-                                TK.ForeColor = Color.Black
-                                AddHandler TK.Click, AddressOf ContextMenuProgramSelection_Click
+                                Dim ProgramSelection As ToolStripMenuItem
+                                ProgramSelection = New ToolStripMenuItem(Language_Strings_For_ProgramMapping(5))
+                                taskmenu.Items.Add(ProgramSelection)
+                                ProgramSelection.ForeColor = Color.Black
+                                AddHandler ProgramSelection.Click, AddressOf ContextMenuProgramSelection_Click
                                 ' The menu click handler gets no cell, so the target row is kept
                                 ' here.
                                 SelectedCell.Row = hti.RowIndex
@@ -238,14 +238,14 @@ Public Class frmProgramMapping
                 If .RowCount > 0 Then
                     'Mapping zurücksetzen
                     APPSettings.Mapping = New List(Of Mapping_)
-                    Dim Temp As Mapping_ = Nothing
+                    Dim MyMapping As Mapping_ = Nothing
                     ' The last row is the grid's empty new-row and is never saved.
                     For Count As Integer = 0 To .RowCount - 2 Step 1
                         'Alle Einträge
                         If Not IsNothing(.Rows(Count).Cells(0).Value) And Not IsNothing(.Rows(Count).Cells(1).Value) Then
-                            Temp.ProgramID = .Rows(Count).Cells(0).Value
-                            Temp.Resource = .Rows(Count).Cells(1).Value
-                            APPSettings.Mapping.Add(Temp)
+                            MyMapping.ProgramID = .Rows(Count).Cells(0).Value
+                            MyMapping.Resource = .Rows(Count).Cells(1).Value
+                            APPSettings.Mapping.Add(MyMapping)
                         End If
                     Next
                 End If

@@ -24,13 +24,13 @@ Module modIniDateien
     ''' </summary>
     Public Function IniRead(ByRef Section As String, ByRef Key As String, Optional ByRef [Default] As String = "", Optional ByRef IniFile As String = "") As String
         Try
-            Dim ActionObj As New Files
+            Dim MyDateisystem As New Files
             If IniFile = "" Then IniFile = IniPath()
             If WaitUntilFileNotInUse(IniFile) = True Then
 
-                Select Case ActionObj.IsUTF8File(APPSettings.FolderAlleUserEinstellungen, IniFile)
+                Select Case MyDateisystem.IsUTF8File(APPSettings.FolderAlleUserEinstellungen, IniFile)
                     Case True
-                        Return ActionObj.Read_INI_Setting_UTF8File(APPSettings.FolderAlleUserEinstellungen, IniFile, Section, Key, [Default])
+                        Return MyDateisystem.Read_INI_Setting_UTF8File(APPSettings.FolderAlleUserEinstellungen, IniFile, Section, Key, [Default])
                     Case False
                         Dim ResString As New StringBuilder(256)
                         Dim lSize As Integer = 0

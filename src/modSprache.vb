@@ -17,7 +17,7 @@ Module modSprache
     ''' window and the language menu ticks.
     ''' </summary>
     Public Sub SpracheLaden()
-        Dim ZeileHere As String = ""
+        Dim Zeile As String = ""
         Dim SprachEntry As String = ""
 
         ' Lists are cleared first so a reload after a language switch does not append to the old
@@ -62,32 +62,32 @@ Module modSprache
                 ' Uses file number 1, which must not be open elsewhere while this loop runs.
                 FileOpen(1, APPSettings.FolderAlleUserEinstellungen & "LanguageFiles\resource.dll", OpenMode.Input)                               ' Reading the Language File of the chosen Language
                 Do Until EOF(1)
-                    ZeileHere = LineInput(1)
+                    Zeile = LineInput(1)
 
                     ' Any line holding both "[" and "]" is taken as a section header, so a text
                     ' line must not contain both brackets.
-                    Select Case (Split(ZeileHere, "[").Length > 1) And (Split(ZeileHere, "]").Length > 1)
+                    Select Case (Split(Zeile, "[").Length > 1) And (Split(Zeile, "]").Length > 1)
                         Case True
-                            SprachEntry = ZeileHere
+                            SprachEntry = Zeile
                         Case False
                             ' Headers must match exactly, including brackets and case. Lines
                             ' before the first header or under an unknown header are dropped.
                             ' Blank lines are kept and take up a position.
                             Select Case SprachEntry
                                 Case "[Menu]"
-                                    Language_Strings_For_Menu.Add(ZeileHere)
+                                    Language_Strings_For_Menu.Add(Zeile)
                                 Case "[Settings]"
-                                    Language_Strings_For_Einstellungen.Add(ZeileHere)
+                                    Language_Strings_For_Einstellungen.Add(Zeile)
                                 Case "[KommentareFuerMSGBOX]"
-                                    Language_Strings_For_KommentareFuerMSGBOX.Add(ZeileHere)
+                                    Language_Strings_For_KommentareFuerMSGBOX.Add(Zeile)
                                 Case "[ProgramMapping]"
-                                    Language_Strings_For_ProgramMapping.Add(ZeileHere)
+                                    Language_Strings_For_ProgramMapping.Add(Zeile)
                                 Case "[LicenseRequest]"
-                                    Language_Strings_For_LizenzRequest.Add(ZeileHere)
+                                    Language_Strings_For_LizenzRequest.Add(Zeile)
                                 Case "[License]"
-                                    Language_Strings_For_Lizenz.Add(ZeileHere)
+                                    Language_Strings_For_Lizenz.Add(Zeile)
                                 Case "[InfoUeber]"
-                                    Language_Strings_For_InfoUeber.Add(ZeileHere)
+                                    Language_Strings_For_InfoUeber.Add(Zeile)
                                 Case Else
                                     'Do Nothing'
                             End Select
