@@ -820,8 +820,8 @@ Public Class frmHaupt
             Catch
                 Return ""
             End Try
-        Catch p As Exception
-            DebugdateiSchreibenUndSchliessen(p.StackTrace)
+        Catch ex As Exception
+            DebugdateiSchreibenUndSchliessen(ex.StackTrace)
         End Try
 
         Return ""
