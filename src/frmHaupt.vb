@@ -855,7 +855,6 @@ Public Class frmHaupt
 
             MyThreadStartPartProgram = Nothing
 
-
             PCD.Parts = PCD.App.PartPrograms
 
             If PCD.Parts.Count > 0 Then
